@@ -4,63 +4,6 @@ using System.Windows.Forms;
 
 namespace jalderen.controls.mobile
 {
-    public class AdvUtils
-    {
-        public static void resizeControl(Control cntrl, bool wordWrap, int offset)
-        {
-            Graphics grfx = cntrl.CreateGraphics();
-            // Measured once on the whole text; with word wrap only its height is used, as the
-            // height of one line.
-            SizeF size = grfx.MeasureString(cntrl.Text, cntrl.Font);
-            // The offset narrows the width that a wrapped line may take, for callers that keep
-            // room beside the text.
-            int availWidth = cntrl.Width - offset;
-            if (wordWrap)
-            {
-                // Only the line count is computed here. The height is that count times the
-                // single-line height, so text with explicit line breaks is not fitted.
-                int lineHeight = (int)size.Height;
-                string Txt = cntrl.Text;
-                // Splits on single spaces only, so two spaces in a row give an empty word that
-                // adds an extra space when joined.
-                string[] words = Txt.Split(' ');
-                // Greedy wrap that reuses the words array in place. The slot at index is
-                // overwritten only after words[i] is read, and index never passes i.
-                int index = 0;//	index of the last word fit in the line
-                for (int i = 1; i < words.Length; i++)
-                {
-                    string testLine = words[index] + " " + words[i];
-                    size = grfx.MeasureString(testLine, cntrl.Font);
-                    // Strict comparison, so a line exactly as wide as the available width moves
-                    // its last word to a new line.
-                    if (size.Width < availWidth)
-                        words[index] = testLine;
-                    else
-                    {
-                        index++;
-                        // A single word wider than the available width still gets a line of its
-                        // own; it is never split.
-                        words[index] = words[i];
-                    }
-                }
-                // For example, three lines of 14 pixels give a client height of 42, while the
-                // width stays unchanged.
-                int rectHeight = (index + 1) * lineHeight;
-                cntrl.ClientSize = new Size(cntrl.Width, rectHeight);
-            }
-            else
-            {
-                // Without wrapping, the control shrinks or grows to the measured size of the whole
-                // text on one line.
-                cntrl.ClientSize = new Size((int)size.Width, (int)size.Height);
-            }
-            // Disposes the Graphics from CreateGraphics after use; the control is repainted at its
-            // new size.
-            cntrl.Invalidate();
-            grfx.Dispose();
-
-        }
-    }
     /// <summary>
     /// Label that draws its own background, border and text, and raises its own Paint event before,
     /// after or instead of that drawing, depending on PaintType.
