@@ -268,6 +268,8 @@ Public Class CSettings
     End Sub
     Friend Sub LoadGlobalSettings()
 
+        ' Rereads the file, so that settings saved by another instance (frmOptions) are seen.
+        ds = Nothing
         sgAppPath = App_Path()
 
 
@@ -310,7 +312,7 @@ Public Class CSettings
     End Sub
     Private Function App_Path() As String
         Dim sTmp As String
-        sTmp = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase)
+        sTmp = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetModules()(0).FullyQualifiedName)
         Return sTmp
     End Function
     Private Function CreateDT(ByVal Settings As String, ByVal key As String, ByVal value As Object) As DataTable

@@ -28,7 +28,7 @@ Partial Class frmAbout
         Me.Label2 = New System.Windows.Forms.Label
         Me.Label1 = New System.Windows.Forms.Label
         Me.SmartPanel1.BackColor = System.Drawing.Color.White
-        Me.SmartPanel1.BodyBackgroudGradient = Lorranex.ModoDegrade.Ninguno
+        Me.SmartPanel1.BodyBackgroudGradient = Lorranex.ModoDegrade.none
         Me.SmartPanel1.BodyBackgroundColor = System.Drawing.Color.White
         Me.SmartPanel1.BodyBackgroundColor2 = System.Drawing.Color.White
         Me.SmartPanel1.BodyBorderColor = System.Drawing.Color.White
@@ -43,7 +43,7 @@ Partial Class frmAbout
         Me.SmartPanel1.SetBodyBackgroundColor2 = False
         Me.SmartPanel1.SetShadow = True
         Me.SmartPanel1.SetTitleBackgroundColor2 = False
-        Me.SmartPanel1.SetTitleBackgroundGradient = Lorranex.ModoDegrade.OndaVertical
+        Me.SmartPanel1.SetTitleBackgroundGradient = Lorranex.ModoDegrade.VerticalBump
         Me.SmartPanel1.SetTitleHeigthArea = 100
         Me.SmartPanel1.ShadowColor = System.Drawing.Color.Black
         Me.SmartPanel1.Size = New System.Drawing.Size(240, 264)

@@ -201,7 +201,7 @@ Partial Class frmMain
         Me.MenuItem29.Text = "Info..."
         Me.MenuItem11.Text = "Hilfe..."
         Me.SmartPanel1.BackColor = System.Drawing.Color.White
-        Me.SmartPanel1.BodyBackgroudGradient = Lorranex.ModoDegrade.V
+        Me.SmartPanel1.BodyBackgroudGradient = Lorranex.ModoDegrade.VerticalToDown
         Me.SmartPanel1.BodyBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
         Me.SmartPanel1.BodyBackgroundColor2 = System.Drawing.Color.White
         Me.SmartPanel1.BodyBorderColor = System.Drawing.Color.White
@@ -223,7 +223,7 @@ Partial Class frmMain
         Me.SmartPanel1.SetBodyBackgroundColor2 = False
         Me.SmartPanel1.SetShadow = True
         Me.SmartPanel1.SetTitleBackgroundColor2 = False
-        Me.SmartPanel1.SetTitleBackgroundGradient = Lorranex.ModoDegrade.V
+        Me.SmartPanel1.SetTitleBackgroundGradient = Lorranex.ModoDegrade.VerticalToDown
         Me.SmartPanel1.SetTitleHeigthArea = 30
         Me.SmartPanel1.ShadowColor = System.Drawing.Color.SkyBlue
         Me.SmartPanel1.Size = New System.Drawing.Size(248, 136)

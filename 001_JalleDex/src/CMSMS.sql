@@ -1,0 +1,8 @@
+-- Schema of the message store CMSMS.SDF (SMSStatus 1 = outbox, 2 = sent).
+CREATE TABLE IF NOT EXISTS SMS (
+  SMSId INTEGER PRIMARY KEY AUTOINCREMENT,
+  SMSText NVARCHAR(160),
+  SMSStatus INTEGER,
+  SMSTo NVARCHAR(50),
+  SMSDate DATETIME
+);
