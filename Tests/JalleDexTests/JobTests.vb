@@ -2,20 +2,7 @@ Imports System.IO
 
 ''' <summary>One test a job of frmMain, used as its menus and controls are used.</summary>
 Public Class JobTests
-    Implements IDisposable
-
-    Protected frm As frmMain
-
-    Public Sub New()
-        Reset()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-            f.Close()
-        Next
-        Environment.SetEnvironmentVariable("POCKETOUTLOOK_CONTACTS", Nothing)
-    End Sub
+    Inherits MainFixture
 
     Private Sub Insert(ByVal sText As String, ByVal sTo As String)
         frm.txtSMS.Text = sText

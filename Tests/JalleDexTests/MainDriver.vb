@@ -109,7 +109,7 @@ Public Module Store
     End Function
 
     ''' <summary>Raises a protected On... method of a control, as the user's input does.</summary>
-    Public Sub Raise(ByVal ctl As Control, ByVal sMethod As String, ByVal e As EventArgs)
+    Public Sub Raise(ByVal ctl As Object, ByVal sMethod As String, ByVal e As EventArgs)
         ctl.GetType().GetMethod(sMethod, BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, New Type() {e.GetType()}, Nothing).Invoke(ctl, New Object() {e})
     End Sub
 
@@ -118,3 +118,21 @@ Public Module Store
         Raise(ctl, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, x, y, 0))
     End Sub
 End Module
+
+''' <summary>Each test starts from a new user's state and closes what it opened.</summary>
+Public MustInherit Class MainFixture
+    Implements IDisposable
+
+    Protected frm As frmMain
+
+    Public Sub New()
+        Reset()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            f.Close()
+        Next
+        Environment.SetEnvironmentVariable("POCKETOUTLOOK_CONTACTS", Nothing)
+    End Sub
+End Class

@@ -124,10 +124,6 @@ class Handler(BaseHTTPRequestHandler):
         self.wfile = socketserver._SocketWriter(self.connection)
         self.tls = True
 
-    def do_GET(self):  # GotInternet only asks whether the ASPSMS server answers
-        u = urlsplit(self.path)
-        self.answer(*((200, 'text/plain', 'ok') if u.path == '/xmlsvr.asp' else (404, 'text/plain', 'not found')))
-
     def do_POST(self):
         body = self.rfile.read(int(self.headers.get('Content-Length') or 0))
         u = urlsplit(self.path)
