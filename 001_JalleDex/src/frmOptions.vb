@@ -3,7 +3,7 @@ Imports Resco.Controls
 Public Class frmOptions
 
     Private oSettings As CSettings
-    Private iOperator As Integer = -1 ' -1 until the options are loaded
+    Private iOperator As Integer
 
     Public Sub New()
         MyBase.New()
@@ -27,7 +27,7 @@ Public Class frmOptions
     ''' previous operator are kept, and those of the chosen one show.
     ''' </summary>
     Private Sub DetailView1_ItemChanged(ByVal sender As Object, ByVal e As ItemEventArgs) Handles DetailView1.ItemChanged
-        If e.Item.Name = "Operator" And iOperator >= 0 Then
+        If e.Item.Name = "Operator" Then
             oSettings.SaveOperatorSettingsFromId(iOperator)
             iOperator = CType(e.Item, ItemComboBox).SelectedIndex
             oSettings.LoadOperatorSettingsFromId(iOperator)

@@ -4,12 +4,6 @@ Imports System.IO
 Public Class JobTests
     Inherits MainFixture
 
-    Private Sub Insert(ByVal sText As String, ByVal sTo As String)
-        frm.txtSMS.Text = sText
-        frm.txtTo.Text = sTo
-        frm.MenuItem23.PerformClick()
-    End Sub
-
     <Fact>
     Public Sub Start_ShowsTextsListCountersAndLastRecipient_AndStartsTheTrial()
         gRegistry = New UtilRegistry

@@ -19,11 +19,15 @@ Public Module MainDriver
         Sql("DELETE FROM SMS")
     End Sub
 
-    Public Sub Sql(ByVal sSQL As String)
+    ''' <summary>Runs a statement on the program's message store, values bound to its ? markers.</summary>
+    Public Sub Sql(ByVal sSQL As String, ByVal ParamArray values() As Object)
         Dim conn As New SqlCeConnection
         conn.ConnectionString = "Data Source=" & Path.Combine(AppDir, "CMSMS.SDF")
         conn.Open()
         Dim cmd As New SqlCeCommand(sSQL, conn)
+        For Each v As Object In values
+            cmd.Parameters.Add("", v)
+        Next
         cmd.ExecuteNonQuery()
         conn.Close()
     End Sub
@@ -84,16 +88,7 @@ End Module
 Public Module Store
     ''' <summary>A stored message, as the program itself would have inserted it.</summary>
     Public Sub AddRow(ByVal sText As String, ByVal iStatus As Integer, ByVal sTo As String, ByVal dDate As Date)
-        Dim conn As New SqlCeConnection
-        conn.ConnectionString = "Data Source=" & Path.Combine(AppDir, "CMSMS.SDF")
-        conn.Open()
-        Dim cmd As New SqlCeCommand("INSERT INTO SMS(SMSText, SMSStatus, SMSTo, SMSDate) VALUES(?,?,?,?)", conn)
-        cmd.Parameters.Add("@SMSText", sText)
-        cmd.Parameters.Add("@SMSStatus", iStatus)
-        cmd.Parameters.Add("@SMSTo", sTo)
-        cmd.Parameters.Add("@SMSDate", dDate)
-        cmd.ExecuteNonQuery()
-        conn.Close()
+        Sql("INSERT INTO SMS(SMSText, SMSStatus, SMSTo, SMSDate) VALUES(?,?,?,?)", sText, iStatus, sTo, dDate)
     End Sub
 
     ''' <summary>A setting as the options dialog saves it.</summary>
@@ -134,5 +129,12 @@ Public MustInherit Class MainFixture
             f.Close()
         Next
         Environment.SetEnvironmentVariable("POCKETOUTLOOK_CONTACTS", Nothing)
+    End Sub
+
+    ''' <summary>Types a message and a recipient and inserts them from the menu.</summary>
+    Protected Sub Insert(ByVal sText As String, ByVal sTo As String)
+        frm.txtSMS.Text = sText
+        frm.txtTo.Text = sTo
+        frm.MenuItem23.PerformClick()
     End Sub
 End Class

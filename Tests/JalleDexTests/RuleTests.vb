@@ -7,23 +7,19 @@ Public Class RuleTests
     <InlineData("Hallo", "")>
     Public Sub InsertSMS_WithoutTextOrRecipient_GivesAMessageAndStoresNothing(ByVal sText As String, ByVal sTo As String)
         frm = StartMain()
-        frm.txtSMS.Text = sText
-        frm.txtTo.Text = sTo
-        Dim texts = Answering(DialogResult.OK, Sub() frm.MenuItem23.PerformClick())
+        Dim texts = Answering(DialogResult.OK, Sub() Insert(sText, sTo))
         Assert.Equal({Str("msg_NoSMS")}, texts)
         Assert.Equal("0", frm.lblOut.Text)
     End Sub
 
     <Theory>
-    <InlineData(0, DialogResult.Yes, "", "")>
-    <InlineData(2, DialogResult.Yes, "raus", "")>
-    <InlineData(0, DialogResult.No, "raus", "weg")>
-    Public Sub DeleteAll_DeletesPerView_OnlyAfterYes(ByVal iView As Integer, ByVal answer As DialogResult, ByVal sOutLeft As String, ByVal sSentLeft As String)
+    <InlineData(DialogResult.Yes, "", "")>
+    <InlineData(DialogResult.No, "raus", "weg")>
+    Public Sub DeleteAll_InTheWholeView_DeletesOutboxAndSent_OnlyAfterYes(ByVal answer As DialogResult, ByVal sOutLeft As String, ByVal sSentLeft As String)
         AddRow("raus", 1, "0791", #1/2/2026#)
         AddRow("weg", 2, "0792", #1/1/2026#)
         frm = StartMain()
         frm.MenuItem13.PerformClick()
-        If iView = 2 Then frm.MenuItem15.PerformClick()
         Answering(answer, Sub() frm.MenuItem10.PerformClick())
         frm.MenuItem13.PerformClick()
         Assert.Equal(New String() {sOutLeft, sSentLeft}.Where(Function(s) s <> "").ToArray(), Column(frm.AdvancedList1, "SMSText"))

@@ -97,9 +97,7 @@ Public Class SendTests
         UseOperator(2, "demo", "secret")
         SetOption("Sendsofort", "1")
         frm = StartMain()
-        frm.txtSMS.Text = "sofort"
-        frm.txtTo.Text = "0791111111"
-        frm.MenuItem23.PerformClick()
+        Insert("sofort", "0791111111")
         Assert.Equal("0", frm.lblOut.Text)
         Assert.Equal("1", frm.lblSent.Text)
     End Sub
