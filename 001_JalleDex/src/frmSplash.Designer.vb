@@ -25,7 +25,6 @@ Partial Class frmSplash
         'tmrClose
         '
         Me.tmrClose.Interval = 1000
-        Me.tmrClose.Enabled = True
         '
         'frmSplash
         '

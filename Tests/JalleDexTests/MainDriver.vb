@@ -63,12 +63,25 @@ Public Module MainDriver
         End Try
     End Sub
 
-    ''' <summary>Runs the action, answers each message box and returns their texts.</summary>
-    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action) As List(Of String)
+    ''' <summary>
+    ''' Runs the action, answers each message box (after iAfterMs, as a user who reads it first)
+    ''' and returns their texts.
+    ''' </summary>
+    Public Function Answering(ByVal answer As DialogResult, ByVal action As Action, Optional ByVal iAfterMs As Integer = 0) As List(Of String)
         Dim texts As New List(Of String)
         Handling("MessageBoxForm", Sub(f)
                                        texts.Add(CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
-                                       f.DialogResult = answer
+                                       If iAfterMs = 0 Then
+                                           f.DialogResult = answer
+                                           Return
+                                       End If
+                                       Dim tmrAnswer As New Timer
+                                       tmrAnswer.Interval = iAfterMs
+                                       AddHandler tmrAnswer.Tick, Sub()
+                                                                      tmrAnswer.Dispose()
+                                                                      f.DialogResult = answer
+                                                                  End Sub
+                                       tmrAnswer.Start()
                                    End Sub, action)
         Return texts
     End Function

@@ -58,7 +58,9 @@ Public Class RuleTests
         gRegistry = New UtilRegistry
         gRegistry.SetValue("SMSP", "Std", fcnEncrypt(CStr(Today.AddDays(-11))))
         AddRow("raus", 1, "0791", Now)
-        Dim texts = Answering(DialogResult.OK, Sub() frm = StartMain())
+        ' The user reads the message for two seconds, longer than the splash's moment.
+        Dim texts = Answering(DialogResult.OK, Sub() frm = StartMain(), 2000)
+        Assert.True(frm.Visible)
         texts.AddRange(Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick()))
         Assert.Equal({Str("msg_Demo"), Str("msg_Demo")}, texts)
         Assert.Equal("1", frm.lblOut.Text)
