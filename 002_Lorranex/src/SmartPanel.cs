@@ -305,10 +305,12 @@ namespace Lorranex
                 if (Possui2CoresTitulo)
                 DesenhaRetanguloDuasCores(e.Graphics, CorFundoTitulo, Cor2Titulo, Rect);
             else
-                e.Graphics.FillRectangle(new SolidBrush(CorFundoTitulo), Rect);
+                using (SolidBrush b = new SolidBrush(CorFundoTitulo))
+                    e.Graphics.FillRectangle(b, Rect);
 
             // The border is drawn after the fill so the fill cannot cover it.
-            e.Graphics.DrawRectangle(new Pen(CorBordaTitulo), Rect);
+            using (Pen p = new Pen(CorBordaTitulo))
+                e.Graphics.DrawRectangle(p, Rect);
 
             SizeF s = e.Graphics.MeasureString(Titulo, FonteTitulo);
             // Centers the text in the title band. With a 20 px band and a 14 px text height, m is
@@ -319,11 +321,14 @@ namespace Lorranex
             // give a two-pixel diagonal shadow.
             if (PossuiSombraTitulo)
             {
-                e.Graphics.DrawString(Titulo, FonteTitulo, new SolidBrush(CorSombraTitulo), Recuo + 1, m + 1);
-                e.Graphics.DrawString(Titulo, FonteTitulo, new SolidBrush(CorSombraTitulo), Recuo + 2, m + 2);
+                SolidBrush b = new SolidBrush(CorSombraTitulo);
+                e.Graphics.DrawString(Titulo, FonteTitulo, b, Recuo + 1, m + 1);
+                e.Graphics.DrawString(Titulo, FonteTitulo, b, Recuo + 2, m + 2);
+                b.Dispose();
             }
 
-            e.Graphics.DrawString(Titulo, FonteTitulo, new SolidBrush(CorTitulo), Recuo, m);
+            using (SolidBrush b = new SolidBrush(CorTitulo))
+                e.Graphics.DrawString(Titulo, FonteTitulo, b, Recuo, m);
 
             // The body starts right below the title band and takes the rest of the height. If
             // TamTitulo is larger than Height, the height here is negative.
@@ -338,16 +343,18 @@ namespace Lorranex
                 if (Possui2CoresCorpo)
                 DesenhaRetanguloDuasCores(e.Graphics, CorFundo, Cor2Corpo, Rect);
             else
-                e.Graphics.FillRectangle(new SolidBrush(CorFundo), Rect);
+                using (SolidBrush b = new SolidBrush(CorFundo))
+                    e.Graphics.FillRectangle(b, Rect);
 
-            e.Graphics.DrawRectangle(new Pen(CorBorda), Rect);
+            using (Pen p = new Pen(CorBorda))
+                e.Graphics.DrawRectangle(p, Rect);
         }
 
         /// <summary>
         /// Builds a one-pixel strip that fades along the gradient direction, then repeats it across
         /// the other axis. The strip alternates between the Cor1 and Cor2 versions, so two
         /// different colors give stripes. A null bitmap makes it rebuild both strips from the
-        /// current size and settings.
+        /// current size and settings; both strips are disposed once drawn.
         /// </summary>
         private void DesenhaRetanguloDegrade(Graphics g, Bitmap bFundo, Bitmap bFundo2, Color Cor1, Color Cor2, Rectangle rect, Double Max, ModoDegrade Modo)
         {
@@ -383,6 +390,10 @@ namespace Lorranex
                     if (rect.Height % 2 == 1) h++;
                     break;
             }
+
+            // A band or body with no length along the axis has nothing to fill.
+            if (h <= 0)
+                return;
 
             if (bFundo == null || bFundo2 == null)
             {
@@ -511,6 +522,9 @@ namespace Lorranex
                             g.DrawImage(bFundo2, i + rect.Left, 1 + rect.Top);
                         break;
                 }
+
+            bFundo.Dispose();
+            bFundo2.Dispose();
         }
 
         /// <summary>
@@ -575,6 +589,9 @@ namespace Lorranex
 
                 g.DrawLine(p, 0, i + rect.Top, rect.Width, i + rect.Top);
             }
+
+            p1.Dispose();
+            p2.Dispose();
         }
 
         /// <summary>

@@ -70,6 +70,8 @@ public class SmartPanelTests
                 Assert.InRange(c.R, want[i] - 2, want[i] + 2);
                 Assert.Equal(255, c.B);
             }
+        p.Height = 20; // no taller than the title band: no body, but the title still paints
+        Assert.True(Near(Render(p).GetPixel(2, 1), Navy));
     }
 
     // Rows 1..6 of the title and of the body, near the full-colour edge: 1 = first colour, 2 = second.
