@@ -224,19 +224,20 @@ namespace jalderen.controls.mobile
                 SolidBrush font = new SolidBrush(this.ForeColor);  
                 
                 // background
-                pe.Graphics.FillRectangle((Brush)new SolidBrush(this.BackColor), this.ClientRectangle);
+                using (Brush back = new SolidBrush(this.BackColor)) pe.Graphics.FillRectangle(back, this.ClientRectangle);
 
                 // border
                 if (this.BorderStyle == BorderStyle.FixedSingle)
-                    pe.Graphics.DrawRectangle(new Pen(this.BorderColor), 0, 0, this.Width - 1, this.Height - 1);
+                    using (Pen border = new Pen(this.BorderColor)) pe.Graphics.DrawRectangle(border, 0, 0, this.Width - 1, this.Height - 1);
                 else if (this.BorderStyle == BorderStyle.Fixed3D)
-                    pe.Graphics.DrawRectangle(new Pen(this.BorderColor), this.ClientRectangle);
+                    using (Pen border = new Pen(this.BorderColor)) pe.Graphics.DrawRectangle(border, this.ClientRectangle);
 
                 // This measures the whole text on one line. The wrap branch uses its height as the
                 // line height, and the no-wrap branch uses it to centre vertically.
                 SizeF textSize = pe.Graphics.MeasureString(Text, Font);
-                // Width left for text after the box. It is the wrap limit and the right edge used
-                // for TopRight and TopCenter. Example: Width 100 gives 88.
+                // Width left after the box, the right edge used for TopRight and TopCenter. Text
+                // starts 4 pixels after the box and keeps 2 from the right edge, so the wrap limit
+                // is cntrlWidth - 6, as in resizeControl. Example: Width 100 gives 88 and 82.
                 int cntrlWidth = this.Width - boxSize;
 
                 #region Wordwrap? Odd to this point
@@ -244,21 +245,21 @@ namespace jalderen.controls.mobile
                 if(WordWrap)
                 {
                     int charHeight = (int)textSize.Height; // will be the height of any character regardless of its actual width
-                    // Wraps on single spaces only. A word wider than cntrlWidth stays whole on its
-                    // own line, and empty text gives one empty line.
+                    // Wraps on single spaces only. A word wider than cntrlWidth - 6 stays whole on
+                    // its own line, and empty text gives one empty line.
                     String[] strTemp = this.Text.Split(' ');
 
                     int counter = 0;
                     // Greedy packing in place. strTemp[counter] collects the current line, and the
                     // next word joins it only if the joined text measures narrower than
-                    // cntrlWidth. Otherwise the word starts a new line. counter never passes i, so
-                    // the writes stay inside the array.
+                    // cntrlWidth - 6. Otherwise the word starts a new line. counter never passes i,
+                    // so the writes stay inside the array.
                     for (int i = 1; i < strTemp.Length; i++)
                     {
                         String temp = strTemp[counter] + " " + strTemp[i];
                         textSize = pe.Graphics.MeasureString(temp, Font);
 
-                        if (textSize.Width < cntrlWidth)
+                        if (textSize.Width < cntrlWidth - 6)
                             strTemp[counter] = temp;
                         else
                         {
@@ -286,13 +287,13 @@ namespace jalderen.controls.mobile
                     if (this.CheckPosition == CheckPositions.FirstLine)
                     {
                         boxY = yOffset;
-                        pe.Graphics.DrawRectangle(new Pen(this.BoxColor), 0, boxY, boxSize, boxSize);
+                        using (Pen boxPen = new Pen(this.BoxColor)) pe.Graphics.DrawRectangle(boxPen, 0, boxY, boxSize, boxSize);
                     }
                     else
                     {
                         // Integer division. With an odd box size the box sits half a pixel high.
                         boxY = this.Height / 2 - boxSize / 2;
-                        pe.Graphics.DrawRectangle(new Pen(this.BoxColor), 0, boxY, boxSize, boxSize);
+                        using (Pen boxPen = new Pen(this.BoxColor)) pe.Graphics.DrawRectangle(boxPen, 0, boxY, boxSize, boxSize);
                     }
 
                     if (this.Checked == true)
@@ -331,6 +332,7 @@ namespace jalderen.controls.mobile
                             pe.Graphics.DrawLine(penToUser, offset + 1, startY, offset + endX, startY + endX - 1);
                             pe.Graphics.DrawLine(penToUser, offset, startY + endX - 1, offset + endX - 1, startY);
                         }
+                        penToUser.Dispose();
                     }
 
                     // One line per step of charHeight. Only TopLeft, TopRight and TopCenter are
@@ -353,9 +355,8 @@ namespace jalderen.controls.mobile
                                 break;
                             case ContentAlignment.TopCenter:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
-                                // TopCenter centres within 0..cntrlWidth, which starts at x 0, so
-                                // the centred text can overlap the box.
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, (cntrlWidth - textSize.Width) / 2, yOffset);
+                                // TopCenter centres within the cntrlWidth pixels right of the box.
+                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, boxSize + (cntrlWidth - textSize.Width) / 2, yOffset);
                                 break;
                         }
                     }
@@ -364,8 +365,44 @@ namespace jalderen.controls.mobile
 
                 else
                 {
-                    // The no-wrap branch draws no box and no check mark. Only the text is painted,
-                    // centred vertically from the whole-string measurement.
+                    // The box and mark are drawn as in the wrap branch, FirstLine lining the box up
+                    // with the single line of text, centred vertically from the whole-string
+                    // measurement.
+                    int boxY;
+                    if (this.CheckPosition == CheckPositions.FirstLine)
+                        boxY = (int)(this.Height - textSize.Height) / 2;
+                    else
+                        boxY = this.Height / 2 - boxSize / 2;
+                    using (Pen boxPen = new Pen(this.BoxColor)) pe.Graphics.DrawRectangle(boxPen, 0, boxY, boxSize, boxSize);
+
+                    if (this.Checked == true)
+                    {
+                        int offset = 2;
+                        int startY = boxY + offset;
+                        int endX = boxSize - (2 * offset);
+                        int halfEndX = endX / 2;
+                        Pen penToUser = new Pen(this.CheckColor);
+                        if (CheckStyle == CheckStyles.Check)
+                        {
+                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX + 1, halfEndX, startY + endX);
+                            pe.Graphics.DrawLine(penToUser, halfEndX, startY + endX, offset + endX, startY);
+                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX, halfEndX, startY + endX - 1);
+                            pe.Graphics.DrawLine(penToUser, halfEndX + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
+                            pe.Graphics.DrawLine(penToUser, halfEndX + 2, startY + endX, offset + endX, startY + 2);
+                        }
+                        else
+                        {
+                            pe.Graphics.DrawLine(penToUser, offset, startY, offset + endX, startY + endX);
+                            pe.Graphics.DrawLine(penToUser, offset, startY + endX, offset + endX, startY);
+                            pe.Graphics.DrawLine(penToUser, offset, startY + 1, offset + endX - 1, startY + endX);
+                            pe.Graphics.DrawLine(penToUser, offset + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(penToUser, offset + 1, startY, offset + endX, startY + endX - 1);
+                            pe.Graphics.DrawLine(penToUser, offset, startY + endX - 1, offset + endX - 1, startY);
+                        }
+                        penToUser.Dispose();
+                    }
+
                     switch (this.TextAlign)
                     {
                         case ContentAlignment.TopLeft:
@@ -375,10 +412,11 @@ namespace jalderen.controls.mobile
                             pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopCenter:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, boxSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
                             break;
                     }
                 }
+                font.Dispose();
             }
 
             // UserPaintAfter handlers draw on top of the finished control.

@@ -249,17 +249,18 @@ namespace jalderen.controls.mobile
                 SolidBrush font = new SolidBrush(this.ForeColor);  
                 
                 // background
-                pe.Graphics.FillRectangle((Brush)new SolidBrush(this.BackColor), this.ClientRectangle);
+                using (Brush back = new SolidBrush(this.BackColor)) pe.Graphics.FillRectangle(back, this.ClientRectangle);
 
                 // border
                 if (this.BorderStyle == BorderStyle.FixedSingle)
-                    pe.Graphics.DrawRectangle(new Pen(this.BorderColor), 0, 0, this.Width - 1, this.Height - 1);
+                    using (Pen border = new Pen(this.BorderColor)) pe.Graphics.DrawRectangle(border, 0, 0, this.Width - 1, this.Height - 1);
                 else if (this.BorderStyle == BorderStyle.Fixed3D)
-                    pe.Graphics.DrawRectangle(new Pen(this.BorderColor), this.ClientRectangle);
+                    using (Pen border = new Pen(this.BorderColor)) pe.Graphics.DrawRectangle(border, this.ClientRectangle);
 
                 SizeF textSize = pe.Graphics.MeasureString(Text, Font);
-                // Width left for text after the circle. It is the wrap limit and the right edge
-                // for TopRight and TopCenter. Example: Width 100 gives 88.
+                // Width left after the circle, the right edge for TopRight and TopCenter. Text
+                // starts 4 pixels after the circle and keeps 2 from the right edge, so the wrap
+                // limit is cntrlWidth - 6, as in resizeControl. Example: Width 100 gives 88 and 82.
                 int cntrlWidth = this.Width - circleSize;
 
                 #region Wordwrap? Odd to this point
@@ -278,7 +279,7 @@ namespace jalderen.controls.mobile
                         String temp = strTemp[counter] + " " + strTemp[i];
                         textSize = pe.Graphics.MeasureString(temp, Font);
 
-                        if (textSize.Width < cntrlWidth)
+                        if (textSize.Width < cntrlWidth - 6)
                             strTemp[counter] = temp;
                         else
                         {
@@ -305,7 +306,7 @@ namespace jalderen.controls.mobile
                     else
                         circleY = this.Height / 2 - circleSize / 2;
 
-                    pe.Graphics.DrawEllipse(new Pen(this.CircleColor), 0, circleY, circleSize, circleSize);
+                    using (Pen circle = new Pen(this.CircleColor)) pe.Graphics.DrawEllipse(circle, 0, circleY, circleSize, circleSize);
 
                     if (this.Selected == true)
                     {
@@ -315,7 +316,7 @@ namespace jalderen.controls.mobile
                         int innerCircleDiameter = circleSize - (2 * offset);
                         // The dot is inset by offset on each side. With circleSize 12 the diameter
                         // is 8, at x 2 and y circleY + 2.
-                        pe.Graphics.FillEllipse((Brush)new SolidBrush(this.RadioColor), 2, startY, innerCircleDiameter, innerCircleDiameter);
+                        using (Brush dot = new SolidBrush(this.RadioColor)) pe.Graphics.FillEllipse(dot, 2, startY, innerCircleDiameter, innerCircleDiameter);
                     }
 
                     // Only TopLeft, TopRight and TopCenter are drawn. Any other alignment leaves
@@ -333,7 +334,7 @@ namespace jalderen.controls.mobile
                                 break;
                             case ContentAlignment.TopCenter:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, (cntrlWidth - textSize.Width) / 2, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, circleSize + (cntrlWidth - textSize.Width) / 2, yOffset);
                                 break;
                         }
                     }
@@ -342,8 +343,17 @@ namespace jalderen.controls.mobile
 
                 else
                 {
-                    // With WordWrap off, no circle or dot is drawn. Only the vertically centred
-                    // text is painted.
+                    // With WordWrap off, the circle and dot are drawn as in the wrap branch, FirstLine
+                    // lining the circle up with the vertically centred text.
+                    int circleY;
+                    if (this.RadioPosition == RadioPositions.FirstLine)
+                        circleY = (int)(this.Height - textSize.Height) / 2;
+                    else
+                        circleY = this.Height / 2 - circleSize / 2;
+                    using (Pen circle = new Pen(this.CircleColor)) pe.Graphics.DrawEllipse(circle, 0, circleY, circleSize, circleSize);
+                    if (this.Selected == true)
+                        using (Brush dot = new SolidBrush(this.RadioColor)) pe.Graphics.FillEllipse(dot, 2, circleY + 2, circleSize - 4, circleSize - 4);
+
                     switch (this.TextAlign)
                     {
                         case ContentAlignment.TopLeft:
@@ -353,10 +363,11 @@ namespace jalderen.controls.mobile
                             pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopCenter:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, circleSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
                             break;
                     }
                 }
+                font.Dispose();
             }
 
             if(PaintType == UserPaintType.UserPaintAfter)

@@ -33,9 +33,8 @@ namespace jalderen.controls.mobile
                     String temp = strTemp[counter] + " " + strTemp[i];
                     textSize = dispG.MeasureString(temp, targetCntrl.Font);
 
-                    // This wraps at Width - buffer, while painting wraps at Width - boxSize. The
-                    // sizing step therefore wraps a little narrower, so it can count more lines
-                    // than are painted.
+                    // This wraps at Width - buffer, as the check box and radio button (buffer box
+                    // size + 6) and the label (buffer 0) wrap their text when painted.
                     int cntrlWidth = targetCntrl.Width - buffer;
 
                     if (textSize.Width < cntrlWidth)
@@ -46,6 +45,7 @@ namespace jalderen.controls.mobile
                         strTemp[counter] = strTemp[i];
                     }
                 }
+                dispG.Dispose();
 
                 // Example: line height 14 and three lines gives 14 * 3 + 18 = 60 pixels.
                 targetCntrl.Height = (int)(charHeight * (counter + 1)) + buffer;

@@ -155,14 +155,14 @@ namespace jalderen.controls.mobile
                 SolidBrush fgBrush = new SolidBrush(ForeColor);
                 // The whole client area is cleared first, so anything drawn by a UserPaintBefore
                 // handler is covered.
-                pe.Graphics.FillRectangle(new SolidBrush(BackColor), ClientRectangle);
+                using (Brush back = new SolidBrush(BackColor)) pe.Graphics.FillRectangle(back, ClientRectangle);
                 // FixedSingle stops one pixel short so its right and bottom edges stay inside the
                 // control. Fixed3D uses the full client rectangle, so those two edges fall outside
                 // and are clipped.
                 if (BorderStyle == BorderStyle.FixedSingle)
-                    pe.Graphics.DrawRectangle(new Pen(BorderColor), 0, 0, Width - 1, Height - 1);
+                    using (Pen border = new Pen(BorderColor)) pe.Graphics.DrawRectangle(border, 0, 0, Width - 1, Height - 1);
                 else if (BorderStyle == BorderStyle.Fixed3D)
-                    pe.Graphics.DrawRectangle(new Pen(BorderColor), ClientRectangle);
+                    using (Pen border = new Pen(BorderColor)) pe.Graphics.DrawRectangle(border, ClientRectangle);
 
                 // Same wrap as resizeControl, but against the full Width with no offset. A label
                 // fitted by the constructor therefore wraps the same way when painted.
@@ -237,6 +237,7 @@ namespace jalderen.controls.mobile
                             break;
                     }
                 }
+                fgBrush.Dispose();
             }
 
             if (PaintType == UserPaintType.UserPaintAfter && Paint != null)
@@ -516,23 +517,23 @@ namespace jalderen.controls.mobile
                         break;
                     case ButtonStyles.Normal:
                         pe.Graphics.FillRectangle(bkBrush, 0, 0, Width, Height);
-                        pe.Graphics.DrawRectangle(new Pen(BorderColor), 0, 0, Width - 1, Height - 1);
+                        using (Pen border = new Pen(BorderColor)) pe.Graphics.DrawRectangle(border, 0, 0, Width - 1, Height - 1);
                         width = Width - 1;
                         height = Height - 1;
                         break;
                     case ButtonStyles.Rounded:
                         // Corners outside the ellipse are filled with the parent's colour, so the
                         // button needs a Parent when painted in a rounded style.
-                        pe.Graphics.FillRectangle(new SolidBrush(Parent.BackColor), 0, 0, Width, Height);
+                        using (Brush corners = new SolidBrush(Parent.BackColor)) pe.Graphics.FillRectangle(corners, 0, 0, Width, Height);
                         pe.Graphics.FillEllipse(bkBrush, 0, 0, Width - 1, Height - 1);
-                        pe.Graphics.DrawEllipse(new Pen(BorderColor), 0, 0, Width - 1, Height - 1);
+                        using (Pen border = new Pen(BorderColor)) pe.Graphics.DrawEllipse(border, 0, 0, Width - 1, Height - 1);
                         width = Width - 1;
                         height = Height - 1;
                         break;
                     case ButtonStyles.Normal3D:
                         // BorderColor fills the whole control and shows as the shadow around the
                         // smaller face.
-                        pe.Graphics.FillRectangle(new SolidBrush(BorderColor), 0, 0, Width, Height);
+                        using (Brush shadow = new SolidBrush(BorderColor)) pe.Graphics.FillRectangle(shadow, 0, 0, Width, Height);
                         if (Pressed)
                         {
                             // While pressed, the face moves from (1,1) to (2,2), so it seems to
@@ -553,8 +554,8 @@ namespace jalderen.controls.mobile
                         }
                         break;
                     case ButtonStyles.Rounded3D:
-                        pe.Graphics.FillRectangle(new SolidBrush(Parent.BackColor), 0, 0, Width, Height);
-                        pe.Graphics.FillEllipse(new SolidBrush(BorderColor), 0, 0, Width - 1, Height - 1);
+                        using (Brush corners = new SolidBrush(Parent.BackColor)) pe.Graphics.FillRectangle(corners, 0, 0, Width, Height);
+                        using (Brush shadow = new SolidBrush(BorderColor)) pe.Graphics.FillEllipse(shadow, 0, 0, Width - 1, Height - 1);
                         if (Pressed)
                         {
                             // Same effect as Normal3D, but the pressed ellipse moves by 3 pixels.
@@ -622,7 +623,7 @@ namespace jalderen.controls.mobile
                                 break;
                             case ContentAlignment.TopRight:
                                 size = pe.Graphics.MeasureString(words[idx], Font);
-                                pe.Graphics.DrawString(words[idx], Font, fgBrush, width - size.Width - 2, lineY);
+                                pe.Graphics.DrawString(words[idx], Font, fgBrush, width - size.Width - 2 + offsetX, lineY);
                                 break;
                             case ContentAlignment.TopCenter:
                                 size = pe.Graphics.MeasureString(words[idx], Font);
@@ -641,7 +642,7 @@ namespace jalderen.controls.mobile
                             pe.Graphics.DrawString(Text, Font, fgBrush, 2 + offsetX, (height - size.Height) / 2 + offsetY);
                             break;
                         case ContentAlignment.TopRight:
-                            pe.Graphics.DrawString(Text, Font, fgBrush, width - size.Width - 2, (height - size.Height) / 2 + offsetY);
+                            pe.Graphics.DrawString(Text, Font, fgBrush, width - size.Width - 2 + offsetX, (height - size.Height) / 2 + offsetY);
                             break;
                         case ContentAlignment.TopCenter:
                             pe.Graphics.DrawString(Text, Font, fgBrush, (width - size.Width) / 2 + offsetX, (height - size.Height) / 2 + offsetY);
@@ -650,6 +651,8 @@ namespace jalderen.controls.mobile
                             break;
                     }
                 }
+                fgBrush.Dispose();
+                bkBrush.Dispose();
             }
             if (PaintType == UserPaintType.UserPaintAfter && Paint != null)
                 Paint(this, pe);

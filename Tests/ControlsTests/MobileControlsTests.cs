@@ -125,6 +125,7 @@ public class MobileControlsTests
     [InlineData(true, AdvCheckBox.CheckPositions.Centered, AdvCheckBox.CheckStyles.X, true)]
     [InlineData(true, AdvCheckBox.CheckPositions.FirstLine, AdvCheckBox.CheckStyles.Check, false)]
     [InlineData(false, AdvCheckBox.CheckPositions.Centered, AdvCheckBox.CheckStyles.Check, true)]
+    [InlineData(false, AdvCheckBox.CheckPositions.FirstLine, AdvCheckBox.CheckStyles.X, true)]
     public void CheckBoxDrawsBoxAtItsPositionAndMarkInItsStyle(bool wrap, AdvCheckBox.CheckPositions pos, AdvCheckBox.CheckStyles style, bool check)
     {
         var c = OnWhite(new AdvCheckBox { WordWrap = wrap, CheckPosition = pos, CheckStyle = style, Checked = check, BoxColor = Color.Blue, CheckColor = Color.Red }, 90, 80, Words);
@@ -132,8 +133,6 @@ public class MobileControlsTests
         var box = Ink(b, Blue);
         var text = Ink(b, Dark);
         Assert.True(text.Left >= 14, "text starts after the box");
-        if (!wrap) { Assert.True(box.IsEmpty && Ink(b, Red).IsEmpty, "no box without WordWrap"); return; }
-
         Assert.Equal(new Size(13, 13), box.Size);
         if (pos == AdvCheckBox.CheckPositions.Centered) Assert.Equal(80 / 2 - 6, box.Top);
         else Assert.InRange(box.Top - text.Top, -4, 0);
@@ -164,7 +163,7 @@ public class MobileControlsTests
         new AdvRadioButton().Selected = true; // no parent, no group: nothing to clear
     }
 
-    // Circle (blue) only with WordWrap; dot (red) inside it only when selected.
+    // Circle (blue) with or without WordWrap; dot (red) inside it only when selected.
     [Theory]
     [InlineData(true, true)]
     [InlineData(true, false)]
@@ -173,8 +172,8 @@ public class MobileControlsTests
     {
         var r = OnWhite(new AdvRadioButton { WordWrap = wrap, Selected = selected, CircleColor = Color.Blue, RadioColor = Color.Red }, 90, 40, "Pick");
         var b = Render(r);
-        Assert.Equal(wrap, !Ink(b, Blue).IsEmpty);
-        Assert.Equal(wrap && selected, Red(b.GetPixel(6, 40 / 2 - 6 + 6)));
+        Assert.False(Ink(b, Blue).IsEmpty);
+        Assert.Equal(selected, Red(b.GetPixel(6, 40 / 2 - 6 + 6)));
         Assert.True(Ink(b, Dark).Left >= 14);
     }
 
