@@ -32,19 +32,24 @@ Public Class CSMS
         sxml = sxml & "</clickAPI>"
 
         sxml = HTTPPOSTEncode(sxml)
-        Dim sURL As String = "http://api.clickatell.com/xml/xml?data=" & sxml
+        Dim sURL As String = "https://api.clickatell.com/xml/xml"
         Try
             Dim req As HttpWebRequest = CType(WebRequest.Create(sURL), HttpWebRequest)
             req.Method = "POST"
             req.Timeout = 10000
-            req.ContentType = "text/plain; charset=utf-8"
+            req.ContentType = "application/x-www-form-urlencoded"
+            Dim myByteArray() As Byte = Encoding.ASCII.GetBytes("data=" & sxml)
+            req.ContentLength = myByteArray.Length
+            Dim newStream As Stream = req.GetRequestStream
+            newStream.Write(myByteArray, 0, myByteArray.Length)
+            newStream.Close()
             myWebResponse = CType(req.GetResponse(), HttpWebResponse)
             If CInt(myWebResponse.StatusCode) = 202 Then
                 Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
                 Dim encode As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
                 Dim sr As New StreamReader(ReceiveStream, encode)
-                Dim sReturn As String = sr.ReadLine
-                nRet = 1
+                Dim sReturn As String = sr.ReadToEnd
+                If InStr(1, sReturn, "apiMsgId", CompareMethod.Text) > 0 Then nRet = 1
             End If
         Catch exc As Exception
             nRet = 99
@@ -73,13 +78,18 @@ Public Class CSMS
         sxml = sxml & "</getBalance>" & vbCrLf
         sxml = sxml & "</clickAPI>"
         sxml = HTTPPOSTEncode(sxml)
-        Dim sURL As String = "http://api.clickatell.com/xml/xml?data=" & sxml
+        Dim sURL As String = "https://api.clickatell.com/xml/xml"
 
         Try
             Dim req As HttpWebRequest = CType(WebRequest.Create(sURL), HttpWebRequest)
             req.Method = "POST"
             req.Timeout = 10000
-            req.ContentType = "text/plain; charset=utf-8"
+            req.ContentType = "application/x-www-form-urlencoded"
+            Dim myByteArray() As Byte = Encoding.ASCII.GetBytes("data=" & sxml)
+            req.ContentLength = myByteArray.Length
+            Dim newStream As Stream = req.GetRequestStream
+            newStream.Write(myByteArray, 0, myByteArray.Length)
+            newStream.Close()
             myWebResponse = CType(req.GetResponse(), HttpWebResponse)
             If CInt(myWebResponse.StatusCode) = 202 Then
                 Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
@@ -127,7 +137,7 @@ Public Class CSMS
         Dim responseData As String
         Dim nRet As Integer = 99
 
-        Dim url As String = "http://xml2.aspsms.com:5098/xmlsvr.asp"
+        Dim url As String = "https://xml2.aspsms.com:5443/xmlsvr.asp"
 
         Try
             Dim request As Net.WebRequest = System.Net.HttpWebRequest.Create(url)
@@ -167,6 +177,7 @@ Public Class CSMS
                     xr.Read()
                     If xr.NodeType = XmlNodeType.Text Then
                         nRet = CInt(Val(xr.Value))
+                        Exit Do
                     End If
                 End If
                 nCount = nCount + 1
@@ -195,7 +206,7 @@ Public Class CSMS
         Dim requestDoc As String
         Dim responseData As String
 
-        Dim url As String = "http://xml1.aspsms.com:5061/xmlsvr.asp"
+        Dim url As String = "https://xml1.aspsms.com:5443/xmlsvr.asp"
 
         Try
             Dim request As Net.WebRequest = System.Net.HttpWebRequest.Create(url)

@@ -94,6 +94,8 @@ Public Class CSettings
 
             'Check to see if we haven't set AppTitle
             If xmlFile.Length = 0 Then SetupXMLFileName(AppTitle)
+            'Read the stored settings first, so that they are written back with this one
+            If ds Is Nothing Then GetXml(Settings)
 
             If ds Is Nothing Then
                 'We don't have a dataset.  That's ok we can create one right now
@@ -189,7 +191,7 @@ Public Class CSettings
             'We didn't get a hit return the default value
             Return keyvalue
         Catch e As Exception
-            Return Nothing
+            Return keyvalue
         End Try
 
     End Function
@@ -258,9 +260,9 @@ Public Class CSettings
 
         '***** General Tab
         CType(DetailView.Items("Sendsofort"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "Sendsofort", 0)
-        CType(DetailView.Items("Infrarot"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "Infrarot", False)
-        CType(DetailView.Items("DTR"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "DTR", True)
-        CType(DetailView.Items("RTS"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "RTS", False)
+        CType(DetailView.Items("Infrarot"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "Infrarot", 0)
+        CType(DetailView.Items("DTR"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "DTR", 1)
+        CType(DetailView.Items("RTS"), ItemCheckBox).CheckState = GetSetting(AppTitle, Settings, "RTS", 0)
         CType(DetailView.Items("Autosend"), ItemNumeric).NumericValue = Convert.ToDecimal(GetSetting(AppTitle, Settings, "Autosend", "0"))
         CType(DetailView.Items("COMTimeout"), ItemNumeric).NumericValue = Convert.ToDecimal(GetSetting(AppTitle, Settings, "COMTimeout", "3000"))
         CType(DetailView.Items("Wait"), ItemNumeric).NumericValue = Convert.ToDecimal(GetSetting(AppTitle, Settings, "Wait", "100"))

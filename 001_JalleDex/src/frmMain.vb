@@ -482,6 +482,8 @@ Public Class frmMain
     End Function
 
     Private Sub SMSSMSBatch()
+        ' A batch started while one runs (through DoEvents below) sends nothing.
+        If bSendBatchActive Then Return
         Dim iSMSSent As Integer = 1
         Dim iCount As Integer = GetOutCount()
         ' The checks run in order. An empty outbox returns silently before any network check. No
@@ -500,6 +502,7 @@ Public Class frmMain
             Dim strSQL As String = "SELECT * FROM SMS WHERE SMSStatus = 1"
             Dim cmd As New SqlServerCe.SqlCeCommand(strSQL, connDB)
             connDB.Open()
+            bSendBatchActive = True
             Try
                 Dim myCommand As New SqlServerCe.SqlCeCommand(strSQL, connDB)
                 reader = myCommand.ExecuteReader
@@ -520,6 +523,7 @@ Public Class frmMain
             Catch ex As Exception
                 MsgBox(gSettings.resMan.GetString("msg_UnableToSendSMS", gSettings.selectedCulture) & vbNewLine & ex.Message)
             Finally
+                bSendBatchActive = False
                 cmd.Dispose()
                 cmd = Nothing
             End Try
@@ -795,7 +799,6 @@ Public Class frmMain
             MsgBox(gSettings.resMan.GetString("msg_NoSMS", gSettings.selectedCulture))
         Else
             InsertRecord()
-            gSettings.giStatus = 2 'show sent
             ReloadList()
             txtSMS.Text = ""
             txtTo.Focus()

@@ -99,7 +99,7 @@ Module modGeneral
     End Function
 
     Public Function OctetsToSeptets(ByVal hexStr As String) As String
-        Dim sBits As String
+        Dim sBits As String = ""
         Dim i As Integer
         Dim sResult As String
         For i = 1 To hexStr.Length Step 2
@@ -128,7 +128,7 @@ Module modGeneral
         Dim bytes(160) As Byte
         Dim sResult As String
         Dim i As Integer
-        Dim sBits As String
+        Dim sBits As String = ""
         For i = 0 To str.Length - 1
             bytes(i) = CByte(Asc(Mid(str, i + 1, 1)))
             sBits &= byteToBits(bytes(i))
@@ -243,6 +243,8 @@ Module modGeneral
 
     Public Function FormatPhone(ByVal num As String) As String
         Dim i As Integer
+        'An odd count of digits is filled with F, so that every digit has its pair
+        If num.Length Mod 2 = 1 Then num &= "F"
         Dim bytes As Byte() = Encoding.ASCII.GetBytes(num)
         For i = 0 To num.Length - 1 Step 2
             Dim bTemp As Byte

@@ -107,6 +107,7 @@ Public Class JobTests
         AddRow("weg", 2, "0792", Now)
         frm = StartMain()
         frm.MenuItem14.PerformClick()
+        Insert("neu", "0793")
         Dim texts = Answering(DialogResult.Yes, Sub() frm.MenuItem10.PerformClick())
         Assert.Equal({Str("msg_DeleteAll")}, texts)
         Assert.Equal(0, frm.AdvancedList1.DataRows.Count)

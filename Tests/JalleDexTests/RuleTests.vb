@@ -67,6 +67,22 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub Settings_SavedByANewInstance_KeepThoseStoredBefore()
+        SetOption("Autosend", "5")
+        Dim s As New CSettings(False)
+        s.SaveSetting("CMSMSIni", "Settings", "Wait", "200")
+        s.LoadGlobalSettings()
+        Assert.Equal(5, s.siAutosend)
+        Assert.Equal(200, s.siWait)
+    End Sub
+
+    <Fact>
+    Public Sub PhoneAndSeptetConversions_TakeOddAndEmptyInput()
+        Assert.Equal("2143658709F1", FormatPhone("12345678901"))
+        Assert.Equal("", septetsToOctets("") & OctetsToSeptets(""))
+    End Sub
+
+    <Fact>
     Public Sub Contacts_NoneWithAMobileNumber_GivesAMessage()
         frm = StartMain()
         Dim texts = Answering(DialogResult.OK, Sub() Raise(frm.cmdTo, "OnClick", EventArgs.Empty))

@@ -45,6 +45,24 @@ Public Class SendTests
     End Sub
 
     <Fact>
+    Public Sub SendNow_AgainWhileTheBatchRuns_SendsEachMessageOnce()
+        UseOperator(1, "demo", "secret")
+        Dim sTag As String = Guid.NewGuid().ToString("N")
+        AddRow("eins " & sTag, 1, "0791111111", Now)
+        AddRow("zwei " & sTag, 1, "0792222222", Now)
+        frm = StartMain()
+        Dim tmrAgain As New Timer With {.Interval = 1}
+        AddHandler tmrAgain.Tick, Sub()
+                                      tmrAgain.Dispose()
+                                      frm.MenuItem8.PerformClick()
+                                  End Sub
+        tmrAgain.Start()
+        frm.MenuItem8.PerformClick()
+        Assert.Equal(2, Logged().Split({sTag}, StringSplitOptions.None).Length - 1)
+        Assert.Equal("2", frm.lblSent.Text)
+    End Sub
+
+    <Fact>
     Public Sub Credits_ShowInTheStatusLine_AndFallWithEachMessage()
         UseOperator(2, "demo", "secret")
         AddRow("eins", 1, "0791111111", Now)
@@ -82,9 +100,11 @@ Public Class SendTests
         Assert.Contains(sText, Logged())
     End Sub
 
-    <Fact>
-    Public Sub ARefusedPassword_LeavesTheMessageInTheOutbox()
-        UseOperator(1, "demo", "falsch")
+    <Theory>
+    <InlineData(1)>
+    <InlineData(2)>
+    Public Sub ARefusedPassword_LeavesTheMessageInTheOutbox(ByVal iOperator As Integer)
+        UseOperator(iOperator, "demo", "falsch")
         AddRow("bleibt", 1, "0791111111", Now)
         frm = StartMain()
         frm.MenuItem8.PerformClick()

@@ -1,7 +1,7 @@
 #!/usr/bin/env python3
 """Stand-in for the four SMS gateway operators that CSMS.vb calls (their servers can't be had here):
 0 own web service (SOAP WS_SendSMS), 1 ASPSMS XML (SendTextSMS, ShowCredits), 2 Clickatell XML
-(sendMsg, getBalance), 3 ZenneTix web service (SOAP singlesms, checkCredits, https).
+(sendMsg, getBalance), 3 ZenneTix web service (SOAP singlesms, checkCredits); all but 0 over https.
 Runs as the HTTP proxy the program reaches through http_proxy; https comes as CONNECT and is
 answered with TLS inside the tunnel. Accounts from GATEWAY_ACCOUNTS (default accounts.json here),
 every delivered message appended as a JSON line to GATEWAY_LOG, port GATEWAY_PORT (default 8642),
@@ -57,20 +57,20 @@ def aspsms(body):
     return 200, 'text/xml', '<aspsms><ErrorCode>%d</ErrorCode>%s</aspsms>' % (code, extra)
 
 
-def clickatell(query):
-    # The XML travels url-encoded in ?data=, each character as %xx of its code (HTTPPOSTEncode).
-    root = ET.fromstring(parse_qs(query, encoding='latin-1')['data'][0])
+def clickatell(body):
+    # The XML travels url-encoded in the posted form field data, each character as %xx of its code (HTTPPOSTEncode).
+    root = ET.fromstring(parse_qs(body.decode('latin-1'), encoding='latin-1')['data'][0])
     req = root[0]
     d = fields(req)
     acc = account('clickatell', d.get('user'), d.get('password'), d.get('api_id'))
-    if acc is None:
-        return 401, 'text/xml', '<clickAPI><xmlErrorResp>Authentication failed</xmlErrorResp></clickAPI>'
+    if acc is None:  # errors come as a document, with the same status as a success
+        return 202, 'text/xml', '<clickAPI><xmlErrorResp><fault>Authentication failed</fault></xmlErrorResp></clickAPI>'
     if req.tag == 'getBalance':  # the caller reads the figure from the line that holds "ok"
         return 202, 'text/xml', '<clickAPI>\n<getBalanceResp>\n<ok>%s</ok>\n</getBalanceResp>\n</clickAPI>\n' % acc['credits']
     if req.tag == 'sendMsg':
         if deliver('clickatell', acc, d.get('from', ''), d.get('to', ''), d.get('text', '')):
             return 202, 'text/xml', '<clickAPI><sendMsgResp><apiMsgId>%d</apiMsgId></sendMsgResp></clickAPI>' % next(MSGID)
-        return 402, 'text/xml', '<clickAPI><xmlErrorResp>No credits left</xmlErrorResp></clickAPI>'
+        return 202, 'text/xml', '<clickAPI><sendMsgResp><fault>No credits left</fault></sendMsgResp></clickAPI>'
     return 400, 'text/plain', 'unknown request'
 
 
@@ -102,9 +102,9 @@ def soap(ns, ops, handler, body):
 
 
 ROUTES = {  # host + path -> (needs TLS, service)
-    'xml1.aspsms.com/xmlsvr.asp': (False, lambda q, b: aspsms(b)),
-    'xml2.aspsms.com/xmlsvr.asp': (False, lambda q, b: aspsms(b)),
-    'api.clickatell.com/xml/xml': (False, lambda q, b: clickatell(q)),
+    'xml1.aspsms.com/xmlsvr.asp': (True, lambda q, b: aspsms(b)),
+    'xml2.aspsms.com/xmlsvr.asp': (True, lambda q, b: aspsms(b)),
+    'api.clickatell.com/xml/xml': (True, lambda q, b: clickatell(b)),
     'www.smsgateway.example/cmsendsms.asmx': (False, lambda q, b: soap('http://tempuri.org/smsuser/CMSendSMS', ('WS_SendSMS',), own, b)),
     'www.zennetix.com/api/webservice.asmx': (True, lambda q, b: soap('http://www.zennetix.com/api/', ('singlesms', 'checkCredits'), zennetix, b)),
 }
