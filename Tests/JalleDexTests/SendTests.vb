@@ -35,31 +35,21 @@ Public Class SendTests
         AddRow("eins " & sTag, 1, "0791111111", Now)
         AddRow("zwei " & sTag, 1, "0792222222", Now)
         frm = StartMain()
-        Dim texts = Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick())
-        Assert.Empty(texts)
-        Assert.Equal("0", frm.lblOut.Text)
-        Assert.Equal("2", frm.lblSent.Text)
-        Assert.Contains("""to"": ""0791111111"", ""text"": ""eins " & sTag, Logged())
-        Assert.Contains("""to"": ""0792222222"", ""text"": ""zwei " & sTag, Logged())
-        Assert.StartsWith(Str("lit_Credits"), frm.lblStatus.Text)
-    End Sub
-
-    <Fact>
-    Public Sub SendNow_AgainWhileTheBatchRuns_SendsEachMessageOnce()
-        UseOperator(1, "demo", "secret")
-        Dim sTag As String = Guid.NewGuid().ToString("N")
-        AddRow("eins " & sTag, 1, "0791111111", Now)
-        AddRow("zwei " & sTag, 1, "0792222222", Now)
-        frm = StartMain()
+        ' The user taps Send Now once more while the batch runs.
         Dim tmrAgain As New Timer With {.Interval = 1}
         AddHandler tmrAgain.Tick, Sub()
                                       tmrAgain.Dispose()
                                       frm.MenuItem8.PerformClick()
                                   End Sub
         tmrAgain.Start()
-        frm.MenuItem8.PerformClick()
+        Dim texts = Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick())
+        Assert.Empty(texts)
         Assert.Equal(2, Logged().Split({sTag}, StringSplitOptions.None).Length - 1)
+        Assert.Equal("0", frm.lblOut.Text)
         Assert.Equal("2", frm.lblSent.Text)
+        Assert.Contains("""to"": ""0791111111"", ""text"": ""eins " & sTag, Logged())
+        Assert.Contains("""to"": ""0792222222"", ""text"": ""zwei " & sTag, Logged())
+        Assert.StartsWith(Str("lit_Credits"), frm.lblStatus.Text)
     End Sub
 
     <Fact>
