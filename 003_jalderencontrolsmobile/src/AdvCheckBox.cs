@@ -221,7 +221,7 @@ namespace jalderen.controls.mobile
 
             if(PaintType != UserPaintType.UserPaintOnly)
             {
-                SolidBrush font = new SolidBrush(this.ForeColor);  
+                SolidBrush textBrush = new SolidBrush(this.ForeColor);  
                 
                 // background
                 using (Brush back = new SolidBrush(this.BackColor)) pe.Graphics.FillRectangle(back, this.ClientRectangle);
@@ -306,7 +306,7 @@ namespace jalderen.controls.mobile
                         int endX = boxSize - (2 * offset);
                         int halfEndX = endX / 2;
 
-                        Pen penToUser = new Pen(this.CheckColor);
+                        Pen checkPen = new Pen(this.CheckColor);
 
                         // Each mark is drawn as three 1-pixel strokes, each shifted by one pixel,
                         // to make it about three pixels thick. The Check is a short stroke down to
@@ -314,25 +314,25 @@ namespace jalderen.controls.mobile
                         if (CheckStyle == CheckStyles.Check)
                         {
                             // this is probably the longest way to draw two lines :)
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX + 1, halfEndX, startY + endX);
-                            pe.Graphics.DrawLine(penToUser, halfEndX, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX, halfEndX, startY + endX - 1);
-                            pe.Graphics.DrawLine(penToUser, halfEndX + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
-                            pe.Graphics.DrawLine(penToUser, halfEndX + 2, startY + endX, offset + endX, startY + 2);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX + 1, halfEndX, startY + endX);
+                            pe.Graphics.DrawLine(checkPen, halfEndX, startY + endX, offset + endX, startY);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX, halfEndX, startY + endX - 1);
+                            pe.Graphics.DrawLine(checkPen, halfEndX + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
+                            pe.Graphics.DrawLine(checkPen, halfEndX + 2, startY + endX, offset + endX, startY + 2);
                         }
                         else
                         {
                             // The X style draws two diagonals across the inset square, each
                             // thickened by the two strokes shifted one pixel each way below it.
-                            pe.Graphics.DrawLine(penToUser, offset, startY, offset + endX, startY + endX); // this will draw a line from upper left to bottom right
-                            pe.Graphics.DrawLine(penToUser, offset, startY + endX, offset + endX, startY); // this will draw a line from upper right to bottom left
-                            pe.Graphics.DrawLine(penToUser, offset, startY + 1, offset + endX - 1, startY + endX);
-                            pe.Graphics.DrawLine(penToUser, offset + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(penToUser, offset + 1, startY, offset + endX, startY + endX - 1);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + endX - 1, offset + endX - 1, startY);
+                            pe.Graphics.DrawLine(checkPen, offset, startY, offset + endX, startY + endX); // this will draw a line from upper left to bottom right
+                            pe.Graphics.DrawLine(checkPen, offset, startY + endX, offset + endX, startY); // this will draw a line from upper right to bottom left
+                            pe.Graphics.DrawLine(checkPen, offset, startY + 1, offset + endX - 1, startY + endX);
+                            pe.Graphics.DrawLine(checkPen, offset + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(checkPen, offset + 1, startY, offset + endX, startY + endX - 1);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + endX - 1, offset + endX - 1, startY);
                         }
-                        penToUser.Dispose();
+                        checkPen.Dispose();
                     }
 
                     // One line per step of charHeight. Only TopLeft, TopRight and TopCenter are
@@ -344,19 +344,19 @@ namespace jalderen.controls.mobile
                             case ContentAlignment.TopLeft:
                                 // The 4-pixel gap puts the text just right of the box. Example:
                                 // boxSize 12 gives x = 16.
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, 4 + boxSize, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, 4 + boxSize, yOffset);
                                 break;
                             case ContentAlignment.TopRight:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
                                 // TopRight aligns the text to cntrlWidth minus 2, not to the
                                 // control's full width. The right strip of boxSize pixels stays
                                 // empty.
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, cntrlWidth - textSize.Width - 2, yOffset);
                                 break;
                             case ContentAlignment.TopCenter:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
                                 // TopCenter centres within the cntrlWidth pixels right of the box.
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, boxSize + (cntrlWidth - textSize.Width) / 2, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, boxSize + (cntrlWidth - textSize.Width) / 2, yOffset);
                                 break;
                         }
                     }
@@ -381,42 +381,42 @@ namespace jalderen.controls.mobile
                         int startY = boxY + offset;
                         int endX = boxSize - (2 * offset);
                         int halfEndX = endX / 2;
-                        Pen penToUser = new Pen(this.CheckColor);
+                        Pen checkPen = new Pen(this.CheckColor);
                         if (CheckStyle == CheckStyles.Check)
                         {
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX + 1, halfEndX, startY + endX);
-                            pe.Graphics.DrawLine(penToUser, halfEndX, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX, halfEndX, startY + endX - 1);
-                            pe.Graphics.DrawLine(penToUser, halfEndX + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
-                            pe.Graphics.DrawLine(penToUser, halfEndX + 2, startY + endX, offset + endX, startY + 2);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX + 1, halfEndX, startY + endX);
+                            pe.Graphics.DrawLine(checkPen, halfEndX, startY + endX, offset + endX, startY);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX, halfEndX, startY + endX - 1);
+                            pe.Graphics.DrawLine(checkPen, halfEndX + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
+                            pe.Graphics.DrawLine(checkPen, halfEndX + 2, startY + endX, offset + endX, startY + 2);
                         }
                         else
                         {
-                            pe.Graphics.DrawLine(penToUser, offset, startY, offset + endX, startY + endX);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + 1, offset + endX - 1, startY + endX);
-                            pe.Graphics.DrawLine(penToUser, offset + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(penToUser, offset + 1, startY, offset + endX, startY + endX - 1);
-                            pe.Graphics.DrawLine(penToUser, offset, startY + endX - 1, offset + endX - 1, startY);
+                            pe.Graphics.DrawLine(checkPen, offset, startY, offset + endX, startY + endX);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + endX, offset + endX, startY);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + 1, offset + endX - 1, startY + endX);
+                            pe.Graphics.DrawLine(checkPen, offset + 1, startY + endX, offset + endX, startY + 1);
+                            pe.Graphics.DrawLine(checkPen, offset + 1, startY, offset + endX, startY + endX - 1);
+                            pe.Graphics.DrawLine(checkPen, offset, startY + endX - 1, offset + endX - 1, startY);
                         }
-                        penToUser.Dispose();
+                        checkPen.Dispose();
                     }
 
                     switch (this.TextAlign)
                     {
                         case ContentAlignment.TopLeft:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, 4 + boxSize, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, 4 + boxSize, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopRight:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopCenter:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, boxSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, boxSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
                             break;
                     }
                 }
-                font.Dispose();
+                textBrush.Dispose();
             }
 
             // UserPaintAfter handlers draw on top of the finished control.

@@ -246,7 +246,7 @@ namespace jalderen.controls.mobile
 
             if(PaintType != UserPaintType.UserPaintOnly)
             {
-                SolidBrush font = new SolidBrush(this.ForeColor);  
+                SolidBrush textBrush = new SolidBrush(this.ForeColor);  
                 
                 // background
                 using (Brush back = new SolidBrush(this.BackColor)) pe.Graphics.FillRectangle(back, this.ClientRectangle);
@@ -326,15 +326,15 @@ namespace jalderen.controls.mobile
                         switch (this.TextAlign)
                         {
                             case ContentAlignment.TopLeft:
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, 4 + circleSize, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, 4 + circleSize, yOffset);
                                 break;
                             case ContentAlignment.TopRight:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, cntrlWidth - textSize.Width - 2, yOffset);
                                 break;
                             case ContentAlignment.TopCenter:
                                 textSize = pe.Graphics.MeasureString(strTemp[i], Font);
-                                pe.Graphics.DrawString(strTemp[i], this.Font, (Brush)font, circleSize + (cntrlWidth - textSize.Width) / 2, yOffset);
+                                pe.Graphics.DrawString(strTemp[i], this.Font, textBrush, circleSize + (cntrlWidth - textSize.Width) / 2, yOffset);
                                 break;
                         }
                     }
@@ -357,17 +357,17 @@ namespace jalderen.controls.mobile
                     switch (this.TextAlign)
                     {
                         case ContentAlignment.TopLeft:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, 4 + circleSize, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, 4 + circleSize, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopRight:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, cntrlWidth - textSize.Width - 2, (this.Height - textSize.Height) / 2);
                             break;
                         case ContentAlignment.TopCenter:
-                            pe.Graphics.DrawString(this.Text, this.Font, (Brush)font, circleSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
+                            pe.Graphics.DrawString(this.Text, this.Font, textBrush, circleSize + (cntrlWidth - textSize.Width) / 2, (this.Height - textSize.Height) / 2);
                             break;
                     }
                 }
-                font.Dispose();
+                textBrush.Dispose();
             }
 
             if(PaintType == UserPaintType.UserPaintAfter)
