@@ -48,7 +48,7 @@ namespace jalderen.controls.mobile
                 dispG.Dispose();
 
                 // Example: line height 14 and three lines gives 14 * 3 + 18 = 60 pixels.
-                targetCntrl.Height = (int)(charHeight * (counter + 1)) + buffer;
+                targetCntrl.Height = charHeight * (counter + 1) + buffer;
             }
         }
     }

@@ -127,7 +127,7 @@ namespace jalderen.controls.mobile
         /// Setting this repaints, so switching between the modes takes effect at once.
         /// </summary>
         public UserPaintType PaintType { get { return p_paintType; } set { p_paintType = value; Invalidate(); } }
-        #region Utilility Functions
+        #region Utility Functions
 
         /// <summary>
         /// Call after changing Text, Font, Width or WordWrap to fit the height again; those setters
@@ -170,8 +170,7 @@ namespace jalderen.controls.mobile
                 if (WordWrap)
                 {
                     int lineHeight = (int)size.Height;
-                    string Txt = Text;
-                    string[] words = Txt.Split(' ');
+                    string[] words = Text.Split(' ');
                     int index = 0;//	index of the last word fit in the line
                     for (int i = 1; i < words.Length; i++)
                     {
@@ -473,7 +472,7 @@ namespace jalderen.controls.mobile
         /// Setting Pressed from code repaints with the pressed colours, just as a mouse press does.
         /// </summary>
         public bool Pressed { get { return p_pressed; } set { p_pressed = value; Invalidate(); } }
-        #region Utilility Functions
+        #region Utility Functions
 
         public void RecalcHeight()
         {
@@ -585,8 +584,7 @@ namespace jalderen.controls.mobile
                 if (WordWrap)
                 {
                     int lineHeight = (int)size.Height;
-                    string Txt = Text;
-                    string[] words = Txt.Split(' ');
+                    string[] words = Text.Split(' ');
                     int index = 0;//	index of the last word fit in the line
                     for (int i = 1; i < words.Length; i++)
                     {
