@@ -425,7 +425,7 @@ namespace Lorranex
                 {
                     // Opacity falls linearly from full color at i = 0. With Max = 0.6 and h = 10,
                     // the last pixel (i = 9) gets 1 - 0.9*0.6 = 0.46.
-                    Opacidade = (Double)i / (Double)h * Max;
+                    Opacidade = (Double)i / h * Max;
                     Color C = CorOpacity(Max - Opacidade + Max2, Cor1);
                     Color C2 = CorOpacity(Max - Opacidade + Max2, Cor2);
                     switch (Modo)
