@@ -11,58 +11,58 @@ Partial Class frmMain
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
         MyBase.Dispose(disposing)
     End Sub
-    Friend WithEvents MenuItem1 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem2 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuFile As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuExit As System.Windows.Forms.MenuItem
     Friend WithEvents SmartPanel1 As Lorranex.SmartPanel
     Friend WithEvents txtSMS As System.Windows.Forms.TextBox
     Friend WithEvents txtTo As System.Windows.Forms.TextBox
-    Friend WithEvents MenuItem3 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOptions As System.Windows.Forms.MenuItem
     Friend WithEvents InputPanel1 As Microsoft.WindowsCE.Forms.InputPanel
-    Friend WithEvents MenuItem5 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuInfo As System.Windows.Forms.MenuItem
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents AdvancedList1 As Resco.Controls.AdvancedList
     Friend WithEvents ALImageList2 As System.Windows.Forms.ImageList
-    Friend WithEvents ContextMenu1 As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem7 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem4 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem8 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem9 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem10 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem12 As System.Windows.Forms.MenuItem
+    Friend WithEvents cmnuList As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuListDeleteSMS As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSMS As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSendNow As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDeleteSeparator As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDeleteAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuViewSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents pnlNetOneStatus As System.Windows.Forms.Panel
     Friend WithEvents tmrAutosend As System.Windows.Forms.Timer
-    Friend WithEvents ColorButton1 As ColorButtonControl.ColorButton
-    Friend WithEvents MenuItem13 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem14 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem15 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem16 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem17 As System.Windows.Forms.MenuItem
+    Friend WithEvents cmdSMS As ColorButtonControl.ColorButton
+    Friend WithEvents mnuShowAll As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShowOutbox As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShowSent As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuOptionsSeparator As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuDeleteSMS As System.Windows.Forms.MenuItem
     Friend WithEvents cmdTo As ColorButtonControl.ColorButton
-    Friend WithEvents MenuItem18 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem19 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem20 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem6 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem22 As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListViewSeparator As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListShowSent As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListShowOutbox As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSendAgain As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListDeleteSeparator As System.Windows.Forms.MenuItem
     Friend WithEvents cmdOutBox As ColorButtonControl.ColorButton
     Friend WithEvents cmdSentBox As ColorButtonControl.ColorButton
     Friend WithEvents lblCounter As jalderen.controls.mobile.AdvLabel
     Friend WithEvents lblSent As jalderen.controls.mobile.AdvLabel
     Friend WithEvents lblOut As jalderen.controls.mobile.AdvLabel
-    Friend WithEvents MenuItem23 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem24 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem25 As System.Windows.Forms.MenuItem
-    Friend WithEvents AdvLabel1 As jalderen.controls.mobile.AdvLabel
-    Friend WithEvents AdvLabel2 As jalderen.controls.mobile.AdvLabel
+    Friend WithEvents mnuInsertSMS As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuSendSeparator As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuListShowAll As System.Windows.Forms.MenuItem
+    Friend WithEvents lblSentCaption As jalderen.controls.mobile.AdvLabel
+    Friend WithEvents lblOutCaption As jalderen.controls.mobile.AdvLabel
     Friend WithEvents lblStatus As jalderen.controls.mobile.AdvLabel
     Friend WithEvents ALImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents advContact As Resco.Controls.AdvancedList
-    Friend WithEvents ContextMenu2 As System.Windows.Forms.ContextMenu
-    Friend WithEvents MenuItem21 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem26 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem27 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem28 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem29 As System.Windows.Forms.MenuItem
-    Friend WithEvents MenuItem11 As System.Windows.Forms.MenuItem
+    Friend WithEvents cmnuContacts As System.Windows.Forms.ContextMenu
+    Friend WithEvents mnuInsertPhone As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuCloseContacts As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuRegister As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuShowCredits As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuAbout As System.Windows.Forms.MenuItem
+    Friend WithEvents mnuHelp As System.Windows.Forms.MenuItem
 #End Region
 
     'NOTE: The following procedure is required by the Windows Form Designer
@@ -102,53 +102,53 @@ Partial Class frmMain
         Me.ALImageList2 = New System.Windows.Forms.ImageList
         Me.ImageList1 = New System.Windows.Forms.ImageList
         Me.MainMenu1 = New System.Windows.Forms.MainMenu
-        Me.MenuItem1 = New System.Windows.Forms.MenuItem
-        Me.MenuItem2 = New System.Windows.Forms.MenuItem
-        Me.MenuItem4 = New System.Windows.Forms.MenuItem
-        Me.MenuItem23 = New System.Windows.Forms.MenuItem
-        Me.MenuItem24 = New System.Windows.Forms.MenuItem
-        Me.MenuItem8 = New System.Windows.Forms.MenuItem
-        Me.MenuItem28 = New System.Windows.Forms.MenuItem
-        Me.MenuItem12 = New System.Windows.Forms.MenuItem
-        Me.MenuItem13 = New System.Windows.Forms.MenuItem
-        Me.MenuItem14 = New System.Windows.Forms.MenuItem
-        Me.MenuItem15 = New System.Windows.Forms.MenuItem
-        Me.MenuItem9 = New System.Windows.Forms.MenuItem
-        Me.MenuItem17 = New System.Windows.Forms.MenuItem
-        Me.MenuItem10 = New System.Windows.Forms.MenuItem
-        Me.MenuItem16 = New System.Windows.Forms.MenuItem
-        Me.MenuItem3 = New System.Windows.Forms.MenuItem
-        Me.MenuItem5 = New System.Windows.Forms.MenuItem
-        Me.MenuItem27 = New System.Windows.Forms.MenuItem
-        Me.MenuItem29 = New System.Windows.Forms.MenuItem
-        Me.MenuItem11 = New System.Windows.Forms.MenuItem
+        Me.mnuFile = New System.Windows.Forms.MenuItem
+        Me.mnuExit = New System.Windows.Forms.MenuItem
+        Me.mnuSMS = New System.Windows.Forms.MenuItem
+        Me.mnuInsertSMS = New System.Windows.Forms.MenuItem
+        Me.mnuSendSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuSendNow = New System.Windows.Forms.MenuItem
+        Me.mnuShowCredits = New System.Windows.Forms.MenuItem
+        Me.mnuViewSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuShowAll = New System.Windows.Forms.MenuItem
+        Me.mnuShowOutbox = New System.Windows.Forms.MenuItem
+        Me.mnuShowSent = New System.Windows.Forms.MenuItem
+        Me.mnuDeleteSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuDeleteSMS = New System.Windows.Forms.MenuItem
+        Me.mnuDeleteAll = New System.Windows.Forms.MenuItem
+        Me.mnuOptionsSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuOptions = New System.Windows.Forms.MenuItem
+        Me.mnuInfo = New System.Windows.Forms.MenuItem
+        Me.mnuRegister = New System.Windows.Forms.MenuItem
+        Me.mnuAbout = New System.Windows.Forms.MenuItem
+        Me.mnuHelp = New System.Windows.Forms.MenuItem
         Me.SmartPanel1 = New Lorranex.SmartPanel
         Me.advContact = New Resco.Controls.AdvancedList
-        Me.ContextMenu2 = New System.Windows.Forms.ContextMenu
-        Me.MenuItem21 = New System.Windows.Forms.MenuItem
-        Me.MenuItem26 = New System.Windows.Forms.MenuItem
-        Me.AdvLabel2 = New jalderen.controls.mobile.AdvLabel
-        Me.AdvLabel1 = New jalderen.controls.mobile.AdvLabel
+        Me.cmnuContacts = New System.Windows.Forms.ContextMenu
+        Me.mnuInsertPhone = New System.Windows.Forms.MenuItem
+        Me.mnuCloseContacts = New System.Windows.Forms.MenuItem
+        Me.lblOutCaption = New jalderen.controls.mobile.AdvLabel
+        Me.lblSentCaption = New jalderen.controls.mobile.AdvLabel
         Me.lblOut = New jalderen.controls.mobile.AdvLabel
         Me.lblSent = New jalderen.controls.mobile.AdvLabel
         Me.lblCounter = New jalderen.controls.mobile.AdvLabel
         Me.cmdSentBox = New ColorButtonControl.ColorButton
         Me.cmdOutBox = New ColorButtonControl.ColorButton
         Me.cmdTo = New ColorButtonControl.ColorButton
-        Me.ColorButton1 = New ColorButtonControl.ColorButton
+        Me.cmdSMS = New ColorButtonControl.ColorButton
         Me.pnlNetOneStatus = New System.Windows.Forms.Panel
         Me.txtTo = New System.Windows.Forms.TextBox
         Me.txtSMS = New System.Windows.Forms.TextBox
         Me.InputPanel1 = New Microsoft.WindowsCE.Forms.InputPanel
         Me.AdvancedList1 = New Resco.Controls.AdvancedList
-        Me.ContextMenu1 = New System.Windows.Forms.ContextMenu
-        Me.MenuItem6 = New System.Windows.Forms.MenuItem
-        Me.MenuItem18 = New System.Windows.Forms.MenuItem
-        Me.MenuItem25 = New System.Windows.Forms.MenuItem
-        Me.MenuItem20 = New System.Windows.Forms.MenuItem
-        Me.MenuItem19 = New System.Windows.Forms.MenuItem
-        Me.MenuItem22 = New System.Windows.Forms.MenuItem
-        Me.MenuItem7 = New System.Windows.Forms.MenuItem
+        Me.cmnuList = New System.Windows.Forms.ContextMenu
+        Me.mnuSendAgain = New System.Windows.Forms.MenuItem
+        Me.mnuListViewSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuListShowAll = New System.Windows.Forms.MenuItem
+        Me.mnuListShowOutbox = New System.Windows.Forms.MenuItem
+        Me.mnuListShowSent = New System.Windows.Forms.MenuItem
+        Me.mnuListDeleteSeparator = New System.Windows.Forms.MenuItem
+        Me.mnuListDeleteSMS = New System.Windows.Forms.MenuItem
         Me.tmrAutosend = New System.Windows.Forms.Timer
         Me.lblStatus = New jalderen.controls.mobile.AdvLabel
         Me.ALImageList1.Images.Add(CType(resources.GetObject("resource"), System.Drawing.Image))
@@ -160,46 +160,46 @@ Partial Class frmMain
         Me.ImageList1.Images.Add(CType(resources.GetObject("resource4"), System.Drawing.Image))
         Me.ImageList1.Images.Add(CType(resources.GetObject("resource5"), System.Drawing.Image))
         Me.ImageList1.ImageSize = New System.Drawing.Size(16, 16)
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem1)
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem4)
-        Me.MainMenu1.MenuItems.Add(Me.MenuItem5)
-        Me.MenuItem1.MenuItems.Add(Me.MenuItem2)
-        Me.MenuItem1.Text = "Datei"
-        Me.MenuItem2.Text = "Exit"
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem23)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem24)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem8)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem28)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem12)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem13)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem14)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem15)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem9)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem17)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem10)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem16)
-        Me.MenuItem4.MenuItems.Add(Me.MenuItem3)
-        Me.MenuItem4.Text = "SMS"
-        Me.MenuItem23.Text = "SMS einfügen"
-        Me.MenuItem24.Text = "-"
-        Me.MenuItem8.Text = "Jetzt senden"
-        Me.MenuItem28.Text = "SMS Guthaben"
-        Me.MenuItem12.Text = "-"
-        Me.MenuItem13.Text = "Alle anzeigen"
-        Me.MenuItem14.Text = "Zeige Outbox"
-        Me.MenuItem15.Text = "Zeige gesendete"
-        Me.MenuItem9.Text = "-"
-        Me.MenuItem17.Text = "Löschen"
-        Me.MenuItem10.Text = "Alle aus Liste löschen"
-        Me.MenuItem16.Text = "-"
-        Me.MenuItem3.Text = "Optionen..."
-        Me.MenuItem5.MenuItems.Add(Me.MenuItem27)
-        Me.MenuItem5.MenuItems.Add(Me.MenuItem29)
-        Me.MenuItem5.MenuItems.Add(Me.MenuItem11)
-        Me.MenuItem5.Text = "Info"
-        Me.MenuItem27.Text = "Registrieren..."
-        Me.MenuItem29.Text = "Info..."
-        Me.MenuItem11.Text = "Hilfe..."
+        Me.MainMenu1.MenuItems.Add(Me.mnuFile)
+        Me.MainMenu1.MenuItems.Add(Me.mnuSMS)
+        Me.MainMenu1.MenuItems.Add(Me.mnuInfo)
+        Me.mnuFile.MenuItems.Add(Me.mnuExit)
+        Me.mnuFile.Text = "Datei"
+        Me.mnuExit.Text = "Exit"
+        Me.mnuSMS.MenuItems.Add(Me.mnuInsertSMS)
+        Me.mnuSMS.MenuItems.Add(Me.mnuSendSeparator)
+        Me.mnuSMS.MenuItems.Add(Me.mnuSendNow)
+        Me.mnuSMS.MenuItems.Add(Me.mnuShowCredits)
+        Me.mnuSMS.MenuItems.Add(Me.mnuViewSeparator)
+        Me.mnuSMS.MenuItems.Add(Me.mnuShowAll)
+        Me.mnuSMS.MenuItems.Add(Me.mnuShowOutbox)
+        Me.mnuSMS.MenuItems.Add(Me.mnuShowSent)
+        Me.mnuSMS.MenuItems.Add(Me.mnuDeleteSeparator)
+        Me.mnuSMS.MenuItems.Add(Me.mnuDeleteSMS)
+        Me.mnuSMS.MenuItems.Add(Me.mnuDeleteAll)
+        Me.mnuSMS.MenuItems.Add(Me.mnuOptionsSeparator)
+        Me.mnuSMS.MenuItems.Add(Me.mnuOptions)
+        Me.mnuSMS.Text = "SMS"
+        Me.mnuInsertSMS.Text = "SMS einfügen"
+        Me.mnuSendSeparator.Text = "-"
+        Me.mnuSendNow.Text = "Jetzt senden"
+        Me.mnuShowCredits.Text = "SMS Guthaben"
+        Me.mnuViewSeparator.Text = "-"
+        Me.mnuShowAll.Text = "Alle anzeigen"
+        Me.mnuShowOutbox.Text = "Zeige Outbox"
+        Me.mnuShowSent.Text = "Zeige gesendete"
+        Me.mnuDeleteSeparator.Text = "-"
+        Me.mnuDeleteSMS.Text = "Löschen"
+        Me.mnuDeleteAll.Text = "Alle aus Liste löschen"
+        Me.mnuOptionsSeparator.Text = "-"
+        Me.mnuOptions.Text = "Optionen..."
+        Me.mnuInfo.MenuItems.Add(Me.mnuRegister)
+        Me.mnuInfo.MenuItems.Add(Me.mnuAbout)
+        Me.mnuInfo.MenuItems.Add(Me.mnuHelp)
+        Me.mnuInfo.Text = "Info"
+        Me.mnuRegister.Text = "Registrieren..."
+        Me.mnuAbout.Text = "Info..."
+        Me.mnuHelp.Text = "Hilfe..."
         Me.SmartPanel1.BackColor = System.Drawing.Color.White
         Me.SmartPanel1.BodyBackgroudGradient = Lorranex.ModoDegrade.VerticalToDown
         Me.SmartPanel1.BodyBackgroundColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
@@ -207,15 +207,15 @@ Partial Class frmMain
         Me.SmartPanel1.BodyBorderColor = System.Drawing.Color.White
         Me.SmartPanel1.BodyMaxBackgroundGradient = 0.4
         Me.SmartPanel1.Controls.Add(Me.advContact)
-        Me.SmartPanel1.Controls.Add(Me.AdvLabel2)
-        Me.SmartPanel1.Controls.Add(Me.AdvLabel1)
+        Me.SmartPanel1.Controls.Add(Me.lblOutCaption)
+        Me.SmartPanel1.Controls.Add(Me.lblSentCaption)
         Me.SmartPanel1.Controls.Add(Me.lblOut)
         Me.SmartPanel1.Controls.Add(Me.lblSent)
         Me.SmartPanel1.Controls.Add(Me.lblCounter)
         Me.SmartPanel1.Controls.Add(Me.cmdSentBox)
         Me.SmartPanel1.Controls.Add(Me.cmdOutBox)
         Me.SmartPanel1.Controls.Add(Me.cmdTo)
-        Me.SmartPanel1.Controls.Add(Me.ColorButton1)
+        Me.SmartPanel1.Controls.Add(Me.cmdSMS)
         Me.SmartPanel1.Controls.Add(Me.pnlNetOneStatus)
         Me.SmartPanel1.Controls.Add(Me.txtTo)
         Me.SmartPanel1.Controls.Add(Me.txtSMS)
@@ -235,7 +235,7 @@ Partial Class frmMain
         Me.SmartPanel1.TitleText = "SMS senden"
         Me.SmartPanel1.TituloForeColor = System.Drawing.Color.Black
         Me.advContact.BackColor = System.Drawing.Color.White
-        Me.advContact.ContextMenu = Me.ContextMenu2
+        Me.advContact.ContextMenu = Me.cmnuContacts
         Me.advContact.DbConnector.SelectedTemplateIndex = 2
         Me.advContact.DbConnector.TemplateIndex = 1
         Me.advContact.Location = New System.Drawing.Point(220, 56)
@@ -285,24 +285,24 @@ Partial Class frmMain
         Me.advContact.Templates.Add(RowTemplate7)
         Me.advContact.Templates.Add(RowTemplate8)
         Me.advContact.Templates.Add(RowTemplate9)
-        Me.ContextMenu2.MenuItems.Add(Me.MenuItem21)
-        Me.ContextMenu2.MenuItems.Add(Me.MenuItem26)
-        Me.MenuItem21.Text = "Einfügen"
-        Me.MenuItem26.Text = "Schliessen"
-        Me.AdvLabel2.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.AdvLabel2.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.AdvLabel2.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.AdvLabel2.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.AdvLabel2.Location = New System.Drawing.Point(6, 60)
-        Me.AdvLabel2.Size = New System.Drawing.Size(28, 16)
-        Me.AdvLabel2.Text = "Out"
-        Me.AdvLabel1.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.AdvLabel1.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.AdvLabel1.BorderStyle = System.Windows.Forms.BorderStyle.None
-        Me.AdvLabel1.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
-        Me.AdvLabel1.Location = New System.Drawing.Point(6, 79)
-        Me.AdvLabel1.Size = New System.Drawing.Size(24, 16)
-        Me.AdvLabel1.Text = "Sent"
+        Me.cmnuContacts.MenuItems.Add(Me.mnuInsertPhone)
+        Me.cmnuContacts.MenuItems.Add(Me.mnuCloseContacts)
+        Me.mnuInsertPhone.Text = "Einfügen"
+        Me.mnuCloseContacts.Text = "Schliessen"
+        Me.lblOutCaption.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.lblOutCaption.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.lblOutCaption.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.lblOutCaption.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.lblOutCaption.Location = New System.Drawing.Point(6, 60)
+        Me.lblOutCaption.Size = New System.Drawing.Size(28, 16)
+        Me.lblOutCaption.Text = "Out"
+        Me.lblSentCaption.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.lblSentCaption.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.lblSentCaption.BorderStyle = System.Windows.Forms.BorderStyle.None
+        Me.lblSentCaption.Font = New System.Drawing.Font("Tahoma", 8.0!, System.Drawing.FontStyle.Regular)
+        Me.lblSentCaption.Location = New System.Drawing.Point(6, 79)
+        Me.lblSentCaption.Size = New System.Drawing.Size(24, 16)
+        Me.lblSentCaption.Text = "Sent"
         Me.lblOut.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
         Me.lblOut.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
         Me.lblOut.BorderStyle = System.Windows.Forms.BorderStyle.None
@@ -369,20 +369,20 @@ Partial Class frmMain
         Me.cmdTo.Size = New System.Drawing.Size(17, 16)
         Me.cmdTo.TextGraphicSpace = 3
         Me.cmdTo.TextShift = False
-        Me.ColorButton1.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.ColorButton1.BackDownColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.ColorButton1.ButtonShape = ColorButtonControl.Shape.Rectangle
-        Me.ColorButton1.ForeColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
-        Me.ColorButton1.ForeDownColor = System.Drawing.Color.Gray
-        Me.ColorButton1.Image = CType(resources.GetObject("ColorButton1.Image"), System.Drawing.Bitmap)
-        Me.ColorButton1.ImageMargin = 0
-        Me.ColorButton1.ImageShift = True
-        Me.ColorButton1.ImageTransparency = True
-        Me.ColorButton1.Location = New System.Drawing.Point(41, 106)
-        Me.ColorButton1.Size = New System.Drawing.Size(26, 24)
-        Me.ColorButton1.Text = "SMS"
-        Me.ColorButton1.TextGraphicSpace = 3
-        Me.ColorButton1.TextShift = False
+        Me.cmdSMS.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.cmdSMS.BackDownColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.cmdSMS.ButtonShape = ColorButtonControl.Shape.Rectangle
+        Me.cmdSMS.ForeColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
+        Me.cmdSMS.ForeDownColor = System.Drawing.Color.Gray
+        Me.cmdSMS.Image = CType(resources.GetObject("cmdSMS.Image"), System.Drawing.Bitmap)
+        Me.cmdSMS.ImageMargin = 0
+        Me.cmdSMS.ImageShift = True
+        Me.cmdSMS.ImageTransparency = True
+        Me.cmdSMS.Location = New System.Drawing.Point(41, 106)
+        Me.cmdSMS.Size = New System.Drawing.Size(26, 24)
+        Me.cmdSMS.Text = "SMS"
+        Me.cmdSMS.TextGraphicSpace = 3
+        Me.cmdSMS.TextShift = False
         Me.pnlNetOneStatus.BackColor = System.Drawing.Color.Red
         Me.pnlNetOneStatus.Location = New System.Drawing.Point(224, 8)
         Me.pnlNetOneStatus.Size = New System.Drawing.Size(10, 10)
@@ -397,7 +397,7 @@ Partial Class frmMain
         Me.txtSMS.Text = ""
         Me.AdvancedList1.BackColor = System.Drawing.Color.White
         Me.AdvancedList1.Border = False
-        Me.AdvancedList1.ContextMenu = Me.ContextMenu1
+        Me.AdvancedList1.ContextMenu = Me.cmnuList
         Me.AdvancedList1.DbConnector.SelectedTemplateIndex = 2
         Me.AdvancedList1.DbConnector.TemplateIndex = 1
         Me.AdvancedList1.GridColor = System.Drawing.Color.DarkCyan
@@ -496,20 +496,20 @@ Partial Class frmMain
         Me.AdvancedList1.Templates.Add(RowTemplate11)
         Me.AdvancedList1.Templates.Add(RowTemplate12)
         Me.AdvancedList1.Templates.Add(RowTemplate13)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem6)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem18)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem25)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem20)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem19)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem22)
-        Me.ContextMenu1.MenuItems.Add(Me.MenuItem7)
-        Me.MenuItem6.Text = "Wiedervorlage"
-        Me.MenuItem18.Text = "-"
-        Me.MenuItem25.Text = "Alle anzeigen"
-        Me.MenuItem20.Text = "Zeige Outbox"
-        Me.MenuItem19.Text = "Zeige gesendete"
-        Me.MenuItem22.Text = "-"
-        Me.MenuItem7.Text = "Löschen"
+        Me.cmnuList.MenuItems.Add(Me.mnuSendAgain)
+        Me.cmnuList.MenuItems.Add(Me.mnuListViewSeparator)
+        Me.cmnuList.MenuItems.Add(Me.mnuListShowAll)
+        Me.cmnuList.MenuItems.Add(Me.mnuListShowOutbox)
+        Me.cmnuList.MenuItems.Add(Me.mnuListShowSent)
+        Me.cmnuList.MenuItems.Add(Me.mnuListDeleteSeparator)
+        Me.cmnuList.MenuItems.Add(Me.mnuListDeleteSMS)
+        Me.mnuSendAgain.Text = "Wiedervorlage"
+        Me.mnuListViewSeparator.Text = "-"
+        Me.mnuListShowAll.Text = "Alle anzeigen"
+        Me.mnuListShowOutbox.Text = "Zeige Outbox"
+        Me.mnuListShowSent.Text = "Zeige gesendete"
+        Me.mnuListDeleteSeparator.Text = "-"
+        Me.mnuListDeleteSMS.Text = "Löschen"
         Me.tmrAutosend.Interval = 60000
         Me.lblStatus.BackColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))
         Me.lblStatus.BorderColor = System.Drawing.Color.FromArgb(CType(CType(140, Byte), Integer), CType(CType(178, Byte), Integer), CType(CType(231, Byte), Integer))

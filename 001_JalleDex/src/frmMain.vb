@@ -142,33 +142,33 @@ Public Class frmMain
     End Sub
 
     Private Sub SetLiteraleFromRessource()
-        MenuItem1.Text = gSettings.resMan.GetString("mnu_File", gSettings.selectedCulture)
-        MenuItem2.Text = gSettings.resMan.GetString("mnu_Exit", gSettings.selectedCulture)
-        MenuItem23.Text = gSettings.resMan.GetString("mnu_InsertSMS", gSettings.selectedCulture)
-        MenuItem8.Text = gSettings.resMan.GetString("mnu_SendNow", gSettings.selectedCulture)
-        MenuItem13.Text = gSettings.resMan.GetString("mnu_ShowAll", gSettings.selectedCulture)
-        MenuItem14.Text = gSettings.resMan.GetString("mnu_ShowOutbox", gSettings.selectedCulture)
-        MenuItem15.Text = gSettings.resMan.GetString("mnu_ShowSent", gSettings.selectedCulture)
-        MenuItem17.Text = gSettings.resMan.GetString("mnu_DeleteSMS", gSettings.selectedCulture)
-        MenuItem10.Text = gSettings.resMan.GetString("mnu_DeleteAll", gSettings.selectedCulture)
-        MenuItem3.Text = gSettings.resMan.GetString("mnu_Options", gSettings.selectedCulture)
-        MenuItem5.Text = gSettings.resMan.GetString("mnu_Info", gSettings.selectedCulture)
-        MenuItem29.Text = gSettings.resMan.GetString("mnu_InfoDetail", gSettings.selectedCulture)
-        MenuItem27.Text = gSettings.resMan.GetString("mnu_Register", gSettings.selectedCulture)
-        MenuItem21.Text = gSettings.resMan.GetString("mnu_InsertPhone", gSettings.selectedCulture)
-        MenuItem26.Text = gSettings.resMan.GetString("mnu_Close", gSettings.selectedCulture)
-        AdvLabel2.Text = gSettings.resMan.GetString("lit_Outbox", gSettings.selectedCulture)
-        AdvLabel1.Text = gSettings.resMan.GetString("lit_Sentbox", gSettings.selectedCulture)
-        ColorButton1.Text = gSettings.resMan.GetString("mnu_SMS", gSettings.selectedCulture)
+        mnuFile.Text = gSettings.resMan.GetString("mnu_File", gSettings.selectedCulture)
+        mnuExit.Text = gSettings.resMan.GetString("mnu_Exit", gSettings.selectedCulture)
+        mnuInsertSMS.Text = gSettings.resMan.GetString("mnu_InsertSMS", gSettings.selectedCulture)
+        mnuSendNow.Text = gSettings.resMan.GetString("mnu_SendNow", gSettings.selectedCulture)
+        mnuShowAll.Text = gSettings.resMan.GetString("mnu_ShowAll", gSettings.selectedCulture)
+        mnuShowOutbox.Text = gSettings.resMan.GetString("mnu_ShowOutbox", gSettings.selectedCulture)
+        mnuShowSent.Text = gSettings.resMan.GetString("mnu_ShowSent", gSettings.selectedCulture)
+        mnuDeleteSMS.Text = gSettings.resMan.GetString("mnu_DeleteSMS", gSettings.selectedCulture)
+        mnuDeleteAll.Text = gSettings.resMan.GetString("mnu_DeleteAll", gSettings.selectedCulture)
+        mnuOptions.Text = gSettings.resMan.GetString("mnu_Options", gSettings.selectedCulture)
+        mnuInfo.Text = gSettings.resMan.GetString("mnu_Info", gSettings.selectedCulture)
+        mnuAbout.Text = gSettings.resMan.GetString("mnu_InfoDetail", gSettings.selectedCulture)
+        mnuRegister.Text = gSettings.resMan.GetString("mnu_Register", gSettings.selectedCulture)
+        mnuInsertPhone.Text = gSettings.resMan.GetString("mnu_InsertPhone", gSettings.selectedCulture)
+        mnuCloseContacts.Text = gSettings.resMan.GetString("mnu_Close", gSettings.selectedCulture)
+        lblOutCaption.Text = gSettings.resMan.GetString("lit_Outbox", gSettings.selectedCulture)
+        lblSentCaption.Text = gSettings.resMan.GetString("lit_Sentbox", gSettings.selectedCulture)
+        cmdSMS.Text = gSettings.resMan.GetString("mnu_SMS", gSettings.selectedCulture)
 
-        MenuItem6.Text = gSettings.resMan.GetString("mnu_SendAgain", gSettings.selectedCulture)
-        MenuItem25.Text = gSettings.resMan.GetString("mnu_ShowAll", gSettings.selectedCulture)
-        MenuItem20.Text = gSettings.resMan.GetString("mnu_ShowOutbox", gSettings.selectedCulture)
-        MenuItem19.Text = gSettings.resMan.GetString("mnu_ShowSent", gSettings.selectedCulture)
-        MenuItem7.Text = gSettings.resMan.GetString("mnu_DeleteSMS", gSettings.selectedCulture)
+        mnuSendAgain.Text = gSettings.resMan.GetString("mnu_SendAgain", gSettings.selectedCulture)
+        mnuListShowAll.Text = gSettings.resMan.GetString("mnu_ShowAll", gSettings.selectedCulture)
+        mnuListShowOutbox.Text = gSettings.resMan.GetString("mnu_ShowOutbox", gSettings.selectedCulture)
+        mnuListShowSent.Text = gSettings.resMan.GetString("mnu_ShowSent", gSettings.selectedCulture)
+        mnuListDeleteSMS.Text = gSettings.resMan.GetString("mnu_DeleteSMS", gSettings.selectedCulture)
 
-        MenuItem28.Text = gSettings.resMan.GetString("mnu_ShowCredits", gSettings.selectedCulture)
-        MenuItem11.Text = gSettings.resMan.GetString("mnu_Hilfe", gSettings.selectedCulture)
+        mnuShowCredits.Text = gSettings.resMan.GetString("mnu_ShowCredits", gSettings.selectedCulture)
+        mnuHelp.Text = gSettings.resMan.GetString("mnu_Hilfe", gSettings.selectedCulture)
 
         Me.Text = gSettings.resMan.GetString("lit_AppTitle", gSettings.selectedCulture)
         AdvancedList1.Templates(0).CellTemplates(0).CellSource.ConstantData = gSettings.resMan.GetString("lit_Date", gSettings.selectedCulture)
@@ -189,7 +189,7 @@ Public Class frmMain
         If Atomic.CF.Network.Connected Then
             pnlNetOneStatus.BackColor = Color.Green
             ' A fresh connection triggers a credit query, which refreshes the status line.
-            doThreadShowCredits()
+            doShowCredits()
         Else
             pnlNetOneStatus.BackColor = Color.Red
         End If
@@ -211,85 +211,85 @@ Public Class frmMain
         SmartPanel1.TitleText = gSettings.resMan.GetString("lit_SendOver", gSettings.selectedCulture) & " " & gSettings.sgOperator
     End Sub
 
-    Private Sub MenuItem2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem2.Click
+    Private Sub mnuExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuExit.Click
         Me.Hide()
         ' The network monitor is disposed before the application exits.
         net.Dispose()
         Application.Exit()
     End Sub
 
-    Private Sub MenuItem3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem3.Click
+    Private Sub mnuOptions_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOptions.Click
         Dim frmOptions As New frmOptions
         frmOptions.ShowDialog()
         InitMainFormFromSettings()
     End Sub
 
-    Private Sub MenuItem6_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem6.Click
+    Private Sub mnuSendAgain_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSendAgain.Click
         Wiedervorlage()
     End Sub
 
-    Private Sub MenuItem7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem7.Click
+    Private Sub mnuListDeleteSMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListDeleteSMS.Click
         DeleteOneRow()
     End Sub
 
-    Private Sub MenuItem8_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem8.Click
+    Private Sub mnuSendNow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSendNow.Click
         If Not CheckDemo() Then
-            doThreadSMSSMSBatch()
-            doThreadShowCredits()
+            doSendSMSBatch()
+            doShowCredits()
         Else
             MsgBox(gSettings.resMan.GetString("msg_Demo", gSettings.selectedCulture))
         End If
     End Sub
 
-    Private Sub MenuItem10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem10.Click
+    Private Sub mnuDeleteAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteAll.Click
         If MsgBox(gSettings.resMan.GetString("msg_DeleteAll", gSettings.selectedCulture), MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
             ' Status 0 means the combined view, so both the outbox (1) and the sent box (2) are
             ' deleted. Rows with status 0 remain.
             If gSettings.giStatus = 0 Then
-                DeletByStatus(1) 'delete outbox
-                DeletByStatus(2) 'delete sentbox
+                DeleteByStatus(1) 'delete outbox
+                DeleteByStatus(2) 'delete sentbox
             Else
-                DeletByStatus(gSettings.giStatus)
+                DeleteByStatus(gSettings.giStatus)
             End If
             ReloadList()
         End If
     End Sub
 
-    Private Sub MenuItem11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem11.Click
+    Private Sub mnuHelp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelp.Click
         Dim frmHelp As New frmHelp
         frmHelp.ShowDialog()
     End Sub
 
-    Private Sub MenuItem13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem13.Click
+    Private Sub mnuShowAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowAll.Click
         gSettings.giStatus = 0 'show all
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem14.Click
+    Private Sub mnuShowOutbox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowOutbox.Click
         gSettings.giStatus = 1 'show outbox
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem15_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem15.Click
+    Private Sub mnuShowSent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowSent.Click
         gSettings.giStatus = 2 'show sent
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem17_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem17.Click
+    Private Sub mnuDeleteSMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuDeleteSMS.Click
         DeleteOneRow()
     End Sub
 
-    Private Sub MenuItem19_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem19.Click
+    Private Sub mnuListShowSent_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListShowSent.Click
         gSettings.giStatus = 2 'show sent
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem20_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem20.Click
+    Private Sub mnuListShowOutbox_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListShowOutbox.Click
         gSettings.giStatus = 1 'show outbox
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem21_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
+    Private Sub mnuInsertPhone_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertPhone.Click
         ' ActiveRowIndex is negative when no contact is selected. Nothing happens in that case.
         If advContact.ActiveRowIndex >= 0 Then
             Dim drRow As Resco.Controls.Row = advContact.DataRows.Item(advContact.ActiveRowIndex)
@@ -313,31 +313,31 @@ Public Class frmMain
         End If
     End Sub
 
-    Private Sub MenuItem23_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
+    Private Sub mnuInsertSMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuInsertSMS.Click
         InsertSMS()
     End Sub
 
-    Private Sub MenuItem25_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem25.Click
+    Private Sub mnuListShowAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuListShowAll.Click
         gSettings.giStatus = 0 'show all
         ReloadDataGrid()
     End Sub
 
-    Private Sub MenuItem26_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem26.Click
+    Private Sub mnuCloseContacts_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuCloseContacts.Click
         'Schliessen
         Me.advContact.Visible = False
         Me.txtTo.Focus()
     End Sub
 
-    Private Sub MenuItem27_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem27.Click
+    Private Sub mnuRegister_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuRegister.Click
         Dim frmReg As New frmRegister
         frmReg.ShowDialog()
     End Sub
 
-    Private Sub MenuItem28_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem28.Click
-        doThreadShowCredits()
+    Private Sub mnuShowCredits_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuShowCredits.Click
+        doShowCredits()
     End Sub
 
-    Private Sub MenuItem29_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem29.Click
+    Private Sub mnuAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuAbout.Click
         Dim frmAbout As New frmAbout
         frmAbout.Show()
     End Sub
@@ -362,7 +362,7 @@ Public Class frmMain
         End If
     End Sub
 
-    Public Sub DeletByID(ByVal SMSId As Integer)
+    Public Sub DeleteByID(ByVal SMSId As Integer)
         Dim cmd As New SqlServerCe.SqlCeCommand
         With cmd
             .Connection = connDB
@@ -371,7 +371,7 @@ Public Class frmMain
         End With
     End Sub
 
-    Public Sub DeletByStatus(ByVal SMSStatus As Integer)
+    Public Sub DeleteByStatus(ByVal SMSStatus As Integer)
         Dim cmd As New SqlServerCe.SqlCeCommand
         With cmd
             .Connection = connDB
@@ -481,7 +481,7 @@ Public Class frmMain
         Return iAnz
     End Function
 
-    Private Sub SMSSMSBatch()
+    Private Sub SendSMSBatch()
         ' A batch started while one runs (through DoEvents below) sends nothing.
         If bSendBatchActive Then Return
         Dim iSMSSent As Integer = 1
@@ -677,7 +677,7 @@ Public Class frmMain
         If iRowIndex >= 0 Then
             Dim drRow As Resco.Controls.Row = AdvancedList1.DataRows.Item(iRowIndex)
             iSMSId = CType(drRow.Item("SMSId"), Integer)
-            DeletByID(iSMSId)
+            DeleteByID(iSMSId)
             ReloadList()
             ' After a delete, the row above becomes active, or the first row when the top row was
             ' removed.
@@ -701,8 +701,8 @@ Public Class frmMain
     ''' </summary>
     Private Sub tmrAutosend_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrAutosend.Tick
         If Not CheckDemo() Then
-            doThreadSMSSMSBatch()
-            doThreadShowCredits()
+            doSendSMSBatch()
+            doShowCredits()
         End If
     End Sub
 
@@ -713,7 +713,7 @@ Public Class frmMain
         InputPanel1.Enabled = True
     End Sub
 
-    Private Sub ColorButton1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ColorButton1.Click
+    Private Sub cmdSMS_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdSMS.Click
 
         InsertSMS()
 
@@ -807,8 +807,8 @@ Public Class frmMain
             ' for the timer or for Send Now.
             If gSettings.sbSendsofort Then
                 If Not CheckDemo() Then
-                    doThreadSMSSMSBatch()
-                    doThreadShowCredits()
+                    doSendSMSBatch()
+                    doShowCredits()
                 Else
                     MsgBox(gSettings.resMan.GetString("msg_Demo", gSettings.selectedCulture))
                 End If
@@ -851,16 +851,16 @@ Public Class frmMain
 #Region "threads"
 
     ''' <summary>
-    ''' Despite the name, this runs synchronously on the caller's thread.
+    ''' Runs synchronously on the caller's thread.
     ''' </summary>
-    Public Sub doThreadSMSSMSBatch()
-        SMSSMSBatch()
+    Public Sub doSendSMSBatch()
+        SendSMSBatch()
     End Sub
 
     ''' <summary>
     ''' Also runs synchronously on the caller's thread.
     ''' </summary>
-    Public Sub doThreadShowCredits()
+    Public Sub doShowCredits()
         ShowCredits()
     End Sub
 #End Region

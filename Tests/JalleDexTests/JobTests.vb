@@ -11,7 +11,7 @@ Public Class JobTests
         AddRow("alt", 1, "0790000000", #1/2/2026#)
         frm = StartMain()
         Assert.Equal("CM Pocket SMS", frm.Text)
-        Assert.Equal("Jetzt senden", frm.MenuItem8.Text)
+        Assert.Equal("Jetzt senden", frm.mnuSendNow.Text)
         Assert.Equal("0791112233", frm.txtTo.Text)
         Assert.Equal(Today, CDate(fcnDecrpt(RegValue("Std"))))
         Assert.Equal(Color.Green, frm.pnlNetOneStatus.BackColor)
@@ -37,11 +37,11 @@ Public Class JobTests
         Assert.True(frm.advContact.Visible)
         Assert.Equal({"Muster Anna", "Beispiel Beat"}, Column(frm.advContact, 0))
         frm.advContact.ActiveRowIndex = 0
-        frm.MenuItem21.PerformClick()
+        frm.mnuInsertPhone.PerformClick()
         Assert.Equal("41791234567", frm.txtTo.Text)
         Assert.False(frm.advContact.Visible)
         Raise(frm.cmdTo, "OnClick", EventArgs.Empty)
-        frm.MenuItem26.PerformClick()
+        frm.mnuCloseContacts.PerformClick()
         Assert.False(frm.advContact.Visible)
     End Sub
 
@@ -60,14 +60,14 @@ Public Class JobTests
         AddRow("raus", 1, "0791", Now)
         AddRow("weg", 2, "0792", Now)
         frm = StartMain()
-        frm.MenuItem14.PerformClick()
+        frm.mnuShowOutbox.PerformClick()
         Assert.Equal({"raus"}, Column(frm.AdvancedList1, "SMSText"))
         Raise(frm.cmdSentBox, "OnClick", EventArgs.Empty)
         Assert.Equal({"weg"}, Column(frm.AdvancedList1, "SMSText"))
         frm.Close()
         frm = StartMain()
         Assert.Equal({"weg"}, Column(frm.AdvancedList1, "SMSText"))
-        frm.MenuItem13.PerformClick()
+        frm.mnuShowAll.PerformClick()
         Assert.Equal(2, frm.AdvancedList1.DataRows.Count)
     End Sub
 
@@ -96,7 +96,7 @@ Public Class JobTests
         AddRow("zwei", 1, "0792", #1/2/2026#)
         frm = StartMain()
         frm.AdvancedList1.ActiveRowIndex = 1
-        frm.MenuItem17.PerformClick()
+        frm.mnuDeleteSMS.PerformClick()
         Assert.Equal({"eins"}, Column(frm.AdvancedList1, "SMSText"))
         Assert.Equal("1", frm.lblOut.Text)
     End Sub
@@ -106,9 +106,9 @@ Public Class JobTests
         AddRow("raus", 1, "0791", Now)
         AddRow("weg", 2, "0792", Now)
         frm = StartMain()
-        frm.MenuItem14.PerformClick()
+        frm.mnuShowOutbox.PerformClick()
         Insert("neu", "0793")
-        Dim texts = Answering(DialogResult.Yes, Sub() frm.MenuItem10.PerformClick())
+        Dim texts = Answering(DialogResult.Yes, Sub() frm.mnuDeleteAll.PerformClick())
         Assert.Equal({Str("msg_DeleteAll")}, texts)
         Assert.Equal(0, frm.AdvancedList1.DataRows.Count)
         Assert.Equal("0", frm.lblOut.Text)
@@ -120,7 +120,7 @@ Public Class JobTests
         AddRow("nochmal", 2, "0795", Now)
         frm = StartMain()
         frm.AdvancedList1.ActiveRowIndex = 0
-        frm.MenuItem6.PerformClick()
+        frm.mnuSendAgain.PerformClick()
         Assert.Equal("nochmal", frm.txtSMS.Text)
         Assert.Equal("0795", frm.txtTo.Text)
     End Sub
@@ -136,7 +136,7 @@ Public Class JobTests
                                    CType(dv.Items("Sendsofort"), Resco.Controls.ItemCheckBox).CheckState = 1
                                    CType(dv.Items("Autosend"), Resco.Controls.ItemNumeric).NumericValue = 5
                                    f.Close()
-                               End Sub, Sub() frm.MenuItem3.PerformClick())
+                               End Sub, Sub() frm.mnuOptions.PerformClick())
         Assert.Equal("Senden über Clickatell", frm.SmartPanel1.TitleText)
         Assert.True(frm.tmrAutosend.Enabled)
         Assert.Equal(300000, frm.tmrAutosend.Interval)
@@ -147,7 +147,7 @@ Public Class JobTests
                                    Assert.Equal("demo", CType(dv.Items("OPUserId"), Resco.Controls.ItemTextBox).Text)
                                    Assert.NotEqual(0, CType(dv.Items("Sendsofort"), Resco.Controls.ItemCheckBox).CheckState)
                                    f.Close()
-                               End Sub, Sub() frm.MenuItem3.PerformClick())
+                               End Sub, Sub() frm.mnuOptions.PerformClick())
         Assert.True(gSettings.sbSendsofort)
     End Sub
 
@@ -159,7 +159,7 @@ Public Class JobTests
                                     CType(f, frmRegister).txtCode.Text = "123"
                                     texts = Answering(DialogResult.OK, Sub() CType(f, frmRegister).cmdOK.PerformClick())
                                     f.Close()
-                                End Sub, Sub() frm.MenuItem27.PerformClick())
+                                End Sub, Sub() frm.mnuRegister.PerformClick())
         Assert.Equal({Str("msg_RegWrong")}, texts)
         Assert.Equal("", RegValue("RegCo"))
     End Sub
@@ -167,7 +167,7 @@ Public Class JobTests
     <Fact>
     Public Sub About_OpensAndClosesWithOK()
         frm = StartMain()
-        frm.MenuItem29.PerformClick()
+        frm.mnuAbout.PerformClick()
         Dim about As frmAbout = Application.OpenForms.OfType(Of frmAbout).Single()
         about.Button1.PerformClick()
         Assert.False(about.Visible)
@@ -180,14 +180,14 @@ Public Class JobTests
         Handling("frmHelp", Sub(f)
                                 sShown = CType(f, frmHelp).WebBrowser1.Controls(0).Text
                                 f.Close()
-                            End Sub, Sub() frm.MenuItem11.PerformClick())
+                            End Sub, Sub() frm.mnuHelp.PerformClick())
         Assert.Contains("Jetzt senden", sShown)
     End Sub
 
     <Fact>
     Public Sub Exit_ClosesTheProgram()
         frm = StartMain()
-        frm.MenuItem2.PerformClick()
+        frm.mnuExit.PerformClick()
         Application.DoEvents()
         Assert.False(frm.Visible)
     End Sub

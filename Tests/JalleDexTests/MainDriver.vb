@@ -148,6 +148,6 @@ Public MustInherit Class MainFixture
     Protected Sub Insert(ByVal sText As String, ByVal sTo As String)
         frm.txtSMS.Text = sText
         frm.txtTo.Text = sTo
-        frm.MenuItem23.PerformClick()
+        frm.mnuInsertSMS.PerformClick()
     End Sub
 End Class

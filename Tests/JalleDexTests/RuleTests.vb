@@ -19,9 +19,9 @@ Public Class RuleTests
         AddRow("raus", 1, "0791", #1/2/2026#)
         AddRow("weg", 2, "0792", #1/1/2026#)
         frm = StartMain()
-        frm.MenuItem13.PerformClick()
-        Answering(answer, Sub() frm.MenuItem10.PerformClick())
-        frm.MenuItem13.PerformClick()
+        frm.mnuShowAll.PerformClick()
+        Answering(answer, Sub() frm.mnuDeleteAll.PerformClick())
+        frm.mnuShowAll.PerformClick()
         Assert.Equal(New String() {sOutLeft, sSentLeft}.Where(Function(s) s <> "").ToArray(), Column(frm.AdvancedList1, "SMSText"))
     End Sub
 
@@ -61,7 +61,7 @@ Public Class RuleTests
         ' The user reads the message for two seconds, longer than the splash's moment.
         Dim texts = Answering(DialogResult.OK, Sub() frm = StartMain(), 2000)
         Assert.True(frm.Visible)
-        texts.AddRange(Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick()))
+        texts.AddRange(Answering(DialogResult.OK, Sub() frm.mnuSendNow.PerformClick()))
         Assert.Equal({Str("msg_Demo"), Str("msg_Demo")}, texts)
         Assert.Equal("1", frm.lblOut.Text)
     End Sub
@@ -106,7 +106,7 @@ Public Class RuleTests
                                    combo.SelectedIndex = 1
                                    users.Add(user.Text)
                                    f.Close()
-                               End Sub, Sub() frm.MenuItem3.PerformClick())
+                               End Sub, Sub() frm.mnuOptions.PerformClick())
         Assert.Equal({"aspuser", "clickuser", "aspuser"}, users)
     End Sub
 End Class

@@ -24,7 +24,7 @@ Public Class SendTests
     End Function
 
     Private Function Credits() As Integer
-        frm.MenuItem28.PerformClick()
+        frm.mnuShowCredits.PerformClick()
         Return CInt(frm.lblStatus.Text.Replace(Str("lit_Credits"), ""))
     End Function
 
@@ -39,10 +39,10 @@ Public Class SendTests
         Dim tmrAgain As New Timer With {.Interval = 1}
         AddHandler tmrAgain.Tick, Sub()
                                       tmrAgain.Dispose()
-                                      frm.MenuItem8.PerformClick()
+                                      frm.mnuSendNow.PerformClick()
                                   End Sub
         tmrAgain.Start()
-        Dim texts = Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick())
+        Dim texts = Answering(DialogResult.OK, Sub() frm.mnuSendNow.PerformClick())
         Assert.Empty(texts)
         Assert.Equal(2, Logged().Split({sTag}, StringSplitOptions.None).Length - 1)
         Assert.Equal("0", frm.lblOut.Text)
@@ -58,7 +58,7 @@ Public Class SendTests
         AddRow("eins", 1, "0791111111", Now)
         frm = StartMain()
         Dim iBefore As Integer = Credits()
-        frm.MenuItem8.PerformClick()
+        frm.mnuSendNow.PerformClick()
         Assert.Equal(iBefore - 1, Credits())
     End Sub
 
@@ -85,7 +85,7 @@ Public Class SendTests
         AddRow(sText, 1, "0791111111", Now)
         frm = StartMain()
         Assert.Equal(Str("lit_SendOver") & " " & sName, frm.SmartPanel1.TitleText)
-        frm.MenuItem8.PerformClick()
+        frm.mnuSendNow.PerformClick()
         Assert.Equal("1", frm.lblSent.Text)
         Assert.Contains(sText, Logged())
     End Sub
@@ -97,7 +97,7 @@ Public Class SendTests
         UseOperator(iOperator, "demo", "falsch")
         AddRow("bleibt", 1, "0791111111", Now)
         frm = StartMain()
-        frm.MenuItem8.PerformClick()
+        frm.mnuSendNow.PerformClick()
         Assert.Equal("1", frm.lblOut.Text)
         Assert.Equal("0", frm.lblSent.Text)
     End Sub
@@ -117,7 +117,7 @@ Public Class SendTests
         UseOperator(1, "demo", "")
         AddRow("bleibt", 1, "0791111111", Now)
         frm = StartMain()
-        Dim texts = Answering(DialogResult.OK, Sub() frm.MenuItem8.PerformClick())
+        Dim texts = Answering(DialogResult.OK, Sub() frm.mnuSendNow.PerformClick())
         Assert.Equal({Str("msg_PasswordUserId")}, texts)
         Assert.Equal("1", frm.lblOut.Text)
     End Sub
