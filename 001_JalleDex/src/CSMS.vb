@@ -44,7 +44,7 @@ Public Class CSMS
             newStream.Write(myByteArray, 0, myByteArray.Length)
             newStream.Close()
             myWebResponse = CType(req.GetResponse(), HttpWebResponse)
-            If CInt(myWebResponse.StatusCode) = 202 Then
+            If myWebResponse.StatusCode = HttpStatusCode.Accepted Then
                 Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
                 Dim encode As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
                 Dim sr As New StreamReader(ReceiveStream, encode)
@@ -91,7 +91,7 @@ Public Class CSMS
             newStream.Write(myByteArray, 0, myByteArray.Length)
             newStream.Close()
             myWebResponse = CType(req.GetResponse(), HttpWebResponse)
-            If CInt(myWebResponse.StatusCode) = 202 Then
+            If myWebResponse.StatusCode = HttpStatusCode.Accepted Then
                 Dim ReceiveStream As Stream = myWebResponse.GetResponseStream()
                 Dim encode As System.Text.Encoding = System.Text.Encoding.GetEncoding("utf-8")
                 Dim sr As New StreamReader(ReceiveStream, encode)
@@ -241,7 +241,7 @@ Public Class CSMS
                 If xr.NodeType = XmlNodeType.Element And xr.Name = "ErrorCode" Then
                     xr.Read()
                     If xr.NodeType = XmlNodeType.Text Then
-                        fCredits = CDbl(Val(xr.Value))
+                        fCredits = Val(xr.Value)
                         If fCredits <> 1 Then
                             fCredits = -1
                             Exit Do
@@ -251,7 +251,7 @@ Public Class CSMS
                 If xr.NodeType = XmlNodeType.Element And xr.Name = "Credits" Then
                     xr.Read()
                     If xr.NodeType = XmlNodeType.Text Then
-                        fCredits = CDbl(Val(xr.Value))
+                        fCredits = Val(xr.Value)
                         Exit Do
                     End If
                 End If

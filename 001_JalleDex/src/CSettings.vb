@@ -313,9 +313,7 @@ Public Class CSettings
 
     End Sub
     Private Function App_Path() As String
-        Dim sTmp As String
-        sTmp = Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetModules()(0).FullyQualifiedName)
-        Return sTmp
+        Return Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().GetModules()(0).FullyQualifiedName)
     End Function
     Private Function CreateDT(ByVal Settings As String, ByVal key As String, ByVal value As Object) As DataTable
         Dim dt As New DataTable(Settings)

@@ -68,8 +68,7 @@ Module modGeneral
             End If
             iChar = srIn.Read()
         Loop
-        Dim sResult As String = swOut.ToString()
-        Return sResult
+        Return swOut.ToString()
     End Function
 
     Public Sub GotInternet()
@@ -248,8 +247,8 @@ Module modGeneral
         Dim bytes As Byte() = Encoding.ASCII.GetBytes(num)
         For i = 0 To num.Length - 1 Step 2
             Dim bTemp As Byte
-            bTemp = CByte(bytes(i).ToString())
-            bytes(i) = CByte(bytes(i + 1).ToString())
+            bTemp = bytes(i)
+            bytes(i) = bytes(i + 1)
             bytes(i + 1) = bTemp
         Next
         Return ByteArrayToString(bytes)
@@ -257,8 +256,7 @@ Module modGeneral
 
     Public Function ByteArrayToString(ByVal BA As Byte()) As String
         Dim enc As New ASCIIEncoding
-        Dim sResult As String = enc.GetString(BA, 0, BA.Length)
-        Return sResult
+        Return enc.GetString(BA, 0, BA.Length)
     End Function
 
     Public Function fcnEncrypt(ByVal valToEncrpt As String) As String
