@@ -297,43 +297,7 @@ namespace jalderen.controls.mobile
                     }
 
                     if (this.Checked == true)
-                    {
-                        // Inset of the mark inside the box. With boxSize 12, endX is 8 and
-                        // halfEndX is 4, so the mark spans about x 2..10 from startY = boxY + 2.
-                        int offset = 2;
-
-                        int startY = boxY + offset;
-                        int endX = boxSize - (2 * offset);
-                        int halfEndX = endX / 2;
-
-                        Pen checkPen = new Pen(this.CheckColor);
-
-                        // Each mark is drawn as three 1-pixel strokes, each shifted by one pixel,
-                        // to make it about three pixels thick. The Check is a short stroke down to
-                        // (halfEndX, startY + endX) and a long stroke up to the top right.
-                        if (CheckStyle == CheckStyles.Check)
-                        {
-                            // this is probably the longest way to draw two lines :)
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX + 1, halfEndX, startY + endX);
-                            pe.Graphics.DrawLine(checkPen, halfEndX, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX, halfEndX, startY + endX - 1);
-                            pe.Graphics.DrawLine(checkPen, halfEndX + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
-                            pe.Graphics.DrawLine(checkPen, halfEndX + 2, startY + endX, offset + endX, startY + 2);
-                        }
-                        else
-                        {
-                            // The X style draws two diagonals across the inset square, each
-                            // thickened by the two strokes shifted one pixel each way below it.
-                            pe.Graphics.DrawLine(checkPen, offset, startY, offset + endX, startY + endX); // this will draw a line from upper left to bottom right
-                            pe.Graphics.DrawLine(checkPen, offset, startY + endX, offset + endX, startY); // this will draw a line from upper right to bottom left
-                            pe.Graphics.DrawLine(checkPen, offset, startY + 1, offset + endX - 1, startY + endX);
-                            pe.Graphics.DrawLine(checkPen, offset + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(checkPen, offset + 1, startY, offset + endX, startY + endX - 1);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + endX - 1, offset + endX - 1, startY);
-                        }
-                        checkPen.Dispose();
-                    }
+                        DrawCheckMark(pe.Graphics, boxY);
 
                     // One line per step of charHeight. Only TopLeft, TopRight and TopCenter are
                     // handled, so any other ContentAlignment draws no text.
@@ -376,32 +340,7 @@ namespace jalderen.controls.mobile
                     using (Pen boxPen = new Pen(this.BoxColor)) pe.Graphics.DrawRectangle(boxPen, 0, boxY, boxSize, boxSize);
 
                     if (this.Checked == true)
-                    {
-                        int offset = 2;
-                        int startY = boxY + offset;
-                        int endX = boxSize - (2 * offset);
-                        int halfEndX = endX / 2;
-                        Pen checkPen = new Pen(this.CheckColor);
-                        if (CheckStyle == CheckStyles.Check)
-                        {
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX + 1, halfEndX, startY + endX);
-                            pe.Graphics.DrawLine(checkPen, halfEndX, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX, halfEndX, startY + endX - 1);
-                            pe.Graphics.DrawLine(checkPen, halfEndX + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
-                            pe.Graphics.DrawLine(checkPen, halfEndX + 2, startY + endX, offset + endX, startY + 2);
-                        }
-                        else
-                        {
-                            pe.Graphics.DrawLine(checkPen, offset, startY, offset + endX, startY + endX);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + endX, offset + endX, startY);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + 1, offset + endX - 1, startY + endX);
-                            pe.Graphics.DrawLine(checkPen, offset + 1, startY + endX, offset + endX, startY + 1);
-                            pe.Graphics.DrawLine(checkPen, offset + 1, startY, offset + endX, startY + endX - 1);
-                            pe.Graphics.DrawLine(checkPen, offset, startY + endX - 1, offset + endX - 1, startY);
-                        }
-                        checkPen.Dispose();
-                    }
+                        DrawCheckMark(pe.Graphics, boxY);
 
                     switch (this.TextAlign)
                     {
@@ -427,6 +366,46 @@ namespace jalderen.controls.mobile
             base.OnPaint(pe);
         }
         
+        // Draws the mark in CheckStyle and CheckColor inside the box whose top is at boxY.
+        private void DrawCheckMark(Graphics g, int boxY)
+        {
+            // Inset of the mark inside the box. With boxSize 12, endX is 8 and
+            // halfEndX is 4, so the mark spans about x 2..10 from startY = boxY + 2.
+            int offset = 2;
+
+            int startY = boxY + offset;
+            int endX = boxSize - (2 * offset);
+            int halfEndX = endX / 2;
+
+            Pen checkPen = new Pen(this.CheckColor);
+
+            // Each mark is drawn as three 1-pixel strokes, each shifted by one pixel,
+            // to make it about three pixels thick. The Check is a short stroke down to
+            // (halfEndX, startY + endX) and a long stroke up to the top right.
+            if (CheckStyle == CheckStyles.Check)
+            {
+                // this is probably the longest way to draw two lines :)
+                g.DrawLine(checkPen, offset, startY + halfEndX + 1, halfEndX, startY + endX);
+                g.DrawLine(checkPen, halfEndX, startY + endX, offset + endX, startY);
+                g.DrawLine(checkPen, offset, startY + halfEndX, halfEndX, startY + endX - 1);
+                g.DrawLine(checkPen, halfEndX + 1, startY + endX, offset + endX, startY + 1);
+                g.DrawLine(checkPen, offset, startY + halfEndX - 1, halfEndX, startY + endX - 2);
+                g.DrawLine(checkPen, halfEndX + 2, startY + endX, offset + endX, startY + 2);
+            }
+            else
+            {
+                // The X style draws two diagonals across the inset square, each
+                // thickened by the two strokes shifted one pixel each way below it.
+                g.DrawLine(checkPen, offset, startY, offset + endX, startY + endX); // this will draw a line from upper left to bottom right
+                g.DrawLine(checkPen, offset, startY + endX, offset + endX, startY); // this will draw a line from upper right to bottom left
+                g.DrawLine(checkPen, offset, startY + 1, offset + endX - 1, startY + endX);
+                g.DrawLine(checkPen, offset + 1, startY + endX, offset + endX, startY + 1);
+                g.DrawLine(checkPen, offset + 1, startY, offset + endX, startY + endX - 1);
+                g.DrawLine(checkPen, offset, startY + endX - 1, offset + endX - 1, startY);
+            }
+            checkPen.Dispose();
+        }
+
         // handle control clicking
         protected override void OnClick(EventArgs e)
         {
